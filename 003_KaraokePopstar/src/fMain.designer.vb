@@ -1,0 +1,52 @@
+Partial Class fMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tbAudioFile As System.Windows.Forms.TextBox
+    Friend WithEvents tbVideoFile As System.Windows.Forms.TextBox
+    Friend WithEvents pnlBottom As System.Windows.Forms.Panel
+    Friend WithEvents StatusText As System.Windows.Forms.Label
+    Friend WithEvents jbtnNextPage As jButton.jButton
+    Friend WithEvents jbtnPrevPage As jButton.jButton
+    Friend WithEvents JangoList1 As zenrerio.JangoList
+    Friend WithEvents JangoPlayList As zenrerio.JangoList
+    Friend WithEvents jbtnSelectedTab2 As jButton.jButton
+    Friend WithEvents jbtnSelectedTab As jButton.jButton
+    Friend WithEvents jbtnAllTracksTab2 As jButton.jButton
+    Friend WithEvents jbtnAllTracksTab As jButton.jButton
+    Friend WithEvents mnuViewTrackList As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuViewFullScreen As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents lblFind As System.Windows.Forms.Label
+    Friend WithEvents pnlFind As System.Windows.Forms.Panel
+    Friend WithEvents pnlSelectedTab As System.Windows.Forms.Panel
+    Friend WithEvents pnlAllTracksTab As System.Windows.Forms.Panel
+    Friend WithEvents pnlPageNav As System.Windows.Forms.Panel
+    Friend WithEvents lblPage As System.Windows.Forms.Label
+    Friend WithEvents jbtnPlay As jButton.jButton
+    Friend WithEvents jbtnPause As jButton.jButton
+    Friend WithEvents jbtnStop As jButton.jButton
+    Friend WithEvents JbtnNext As jButton.jButton
+    Friend WithEvents pnlBuffer As System.Windows.Forms.Panel
+    Friend WithEvents JbtnUpdate As jButton.jButton
+    Friend WithEvents JbtnDelete As jButton.jButton
+    Friend WithEvents lblAudioFile As System.Windows.Forms.Label
+    Friend WithEvents lblVideoFile As System.Windows.Forms.Label
+    Friend WithEvents lblArtist As System.Windows.Forms.Label
+    Friend WithEvents lblTitle As System.Windows.Forms.Label
+    Friend WithEvents lblCountDown As System.Windows.Forms.Label
+    Friend WithEvents mnuTracksRemove As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuTracksRemoveAll As System.Windows.Forms.MenuItem
+    Private WithEvents mnuTracks As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuHelpOnlineHelp As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem7 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuTracksSort As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuTracksSortTitle As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuTracksSortArtist As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuTracksSortDateAdded As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuTracksSortPlayCount As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem5 As System.Windows.Forms.MenuItem
+    Friend WithEvents AudioDjStudio1 As AudioDjStudio.AudioDjStudio
+    Friend WithEvents AxCDG1 As AxCDGPlayer.AxCDG
+    Friend WithEvents mnuHelpPurchase As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuRegDivider As System.Windows.Forms.MenuItem
+End Class
