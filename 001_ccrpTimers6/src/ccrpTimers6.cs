@@ -463,15 +463,12 @@ namespace ccrpTimers6
 	/// <summary>
 	/// The delegate types the providers store. ComVisible false keeps them out of what COM can see.
 	/// </summary>
-	[TypeLibType(16)]
 	[ComVisible(false)]
 	public delegate void __ccrpCountdown_TickEventHandler([In] int TimeRemaining);
 
-	[TypeLibType(16)]
 	[ComVisible(false)]
 	public delegate void __ccrpCountdown_TimerEventHandler();
 
-	[TypeLibType(16)]
 	[ComVisible(false)]
 	public delegate void __ccrpTimer_TimerEventHandler([In] int Milliseconds);
 
@@ -529,6 +526,18 @@ namespace ccrpTimers6
 
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		public virtual extern void Timer([In] int Milliseconds);
+
+		[MethodImpl(MethodImplOptions.InternalCall)]
+		public virtual extern void add_Timer(__ccrpCountdown_TimerEventHandler TimerDelegate);
+
+		[MethodImpl(MethodImplOptions.InternalCall)]
+		public virtual extern void remove_Timer(__ccrpCountdown_TimerEventHandler TimerDelegate);
+
+		[MethodImpl(MethodImplOptions.InternalCall)]
+		public virtual extern void add_Tick(__ccrpCountdown_TickEventHandler TickDelegate);
+
+		[MethodImpl(MethodImplOptions.InternalCall)]
+		public virtual extern void remove_Tick(__ccrpCountdown_TickEventHandler TickDelegate);
 	}
 
 	/// <summary>
@@ -565,5 +574,11 @@ namespace ccrpTimers6
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[DispId(1610809352)]
 		public virtual extern void About();
+
+		[MethodImpl(MethodImplOptions.InternalCall)]
+		public virtual extern void add_Timer(__ccrpTimer_TimerEventHandler TimerDelegate);
+
+		[MethodImpl(MethodImplOptions.InternalCall)]
+		public virtual extern void remove_Timer(__ccrpTimer_TimerEventHandler TimerDelegate);
 	}
 }

@@ -11,7 +11,7 @@ Public Class Mimbari
 
     Public Sub New()
         'Initial the ini file
-        MIniFile = System.IO.Path.GetDirectoryName(Environment.SystemDirectory) + "\" + "ralvivex.jkp"
+        MIniFile = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\" + "ralvivex.jkp"
         MimbariIni = New cIniFile
     End Sub
 

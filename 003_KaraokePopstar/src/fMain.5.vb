@@ -9,12 +9,6 @@ Partial Public Class fMain
 #Region " Declarations "
 
     ''' <summary>
-    ''' Written only by tmrTrial_Tick: False when the stored key verifies, True in every other case,
-    ''' including a trial that has not yet expired.
-    ''' </summary>
-    Private TrialLocked As Boolean
-
-    ''' <summary>
     ''' Third argument of UI_ShowPanels; the View menu picks Video or Data, while the other callers
     ''' pass CurrentContentView so the content pane stays as it is.
     ''' </summary>

@@ -48,7 +48,7 @@ Public Class DataMatrix
         Rows.Add(cData)
     End Sub
 
-    Default Public Property ColumnValue(ByVal RowIndex As Integer, ByVal ColumnName As String) As String
+    Default Public Property Value(ByVal RowIndex As Integer, ByVal ColumnName As String) As String
         Get
             Try
                 Return Rows(RowIndex)(ColumnName)
@@ -474,7 +474,7 @@ Public Class DataManager
     'END OF CLASS VARIABLES
     '********************************************************************
     'These functions handle workin directly with the data
-    Public Sub SubmitDataChange(ByVal ColumnName As String, ByVal Value As String, Optional ByVal StringEncode As Boolean = False)
+    Public Sub SubmitDataChange(ByVal ColumnName As String, ByVal Value As String, Optional ByVal StringEncode As Boolean = True)
         'Identify that you want to addd or change a column in the database
         'prepare the value to be entered into the SQL string
         Dim objParam As New NameValuePairStructure
@@ -571,7 +571,7 @@ Public Class DataManager
     '////////////////////////////////////////////////////////////////////////////
     ' I USE THESE TO HELP GENERATE THE RECORDSET STRING
     '////////////////////////////////////////////////////////////////////////////
-    Public Sub SubmitSortKey(ByVal ColumnName As String, ByVal Value As SortMethodOptions)
+    Public Sub SubmitSortKey(ByVal ColumnName As String, Optional ByVal Value As SortMethodOptions = SortMethodOptions.Ascending)
         'Add a sort key to the collection
         Dim objParam As New SortOrderStructure
 

@@ -67,6 +67,32 @@ namespace CDGPlayer
     [ClassInterface(ClassInterfaceType.None)]
     public class CDGProcessorClass : _CDGProcessor, CDGProcessor, __CDGProcessor_Event
     {
+        [MethodImpl(MethodImplOptions.InternalCall), SpecialName]
+        public virtual extern void _VtblGap8();
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void add_NewBorderColor(__CDGProcessor_NewBorderColorEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void remove_NewBorderColor(__CDGProcessor_NewBorderColorEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void add_ScreenMouseUp(__CDGProcessor_ScreenMouseUpEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void remove_ScreenMouseUp(__CDGProcessor_ScreenMouseUpEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void add_FileLoaded(__CDGProcessor_FileLoadedEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void remove_FileLoaded(__CDGProcessor_FileLoadedEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void add_FilePlayingStopped(__CDGProcessor_FilePlayingStoppedEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void remove_FilePlayingStopped(__CDGProcessor_FilePlayingStoppedEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void add_FilePlayingPaused(__CDGProcessor_FilePlayingPausedEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void remove_FilePlayingPaused(__CDGProcessor_FilePlayingPausedEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void add_FilePlayingEnded(__CDGProcessor_FilePlayingEndedEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void remove_FilePlayingEnded(__CDGProcessor_FilePlayingEndedEventHandler handler);
         /// <summary>
         /// Indexed property: the getter and setter share one DispId, with the index first and the
         /// new value last in the setter. The index is passed by ref, so a variable rather than a
@@ -161,6 +187,12 @@ namespace CDGPlayer
     {
         [SpecialName]
         void _VtblGap7_482();
+        [DispId(1745027072)]
+        short RefreshRate { get; set; }
+        [DispId(1745027073)]
+        bool StretchDisplay { get; set; }
+        [DispId(1745027074)]
+        string Zimbar { set; }
         [DispId(0x60030003)]
         void ShowScreen();
         [DispId(0x60030004)]
@@ -309,4 +341,58 @@ namespace CDGPlayer
     /// </summary>
     [ComVisible(false)]
     public delegate void __CDGProcessor_NewBorderColorEventHandler([In] int NewColor);
+
+    /// <summary>
+    /// The coclass interfaces: each carries its class's default interface identifier and names the
+    /// class through CoClass, so the pair can be used where type-library import would use them.
+    /// </summary>
+    [ComImport, Guid("9DE5EACB-BB07-4C12-9A45-7516AC6AAB91"), CoClass(typeof(CDGClass))]
+    public interface CDG : _CDG, __CDG_Event
+    {
+    }
+
+    [ComImport, Guid("DFFC634D-997B-45DC-AE22-877CFE3D3C31"), CoClass(typeof(CDGProcessorClass))]
+    public interface CDGProcessor : _CDGProcessor, __CDGProcessor_Event
+    {
+    }
+
+    /// <summary>
+    /// The event interfaces tie each source interface to the provider that advises sinks on it;
+    /// the add_ and remove_ pairs are the ones the providers implement.
+    /// </summary>
+    [ComEventInterface(typeof(__CDG), typeof(__CDG_EventProvider)), ComVisible(false)]
+    public interface __CDG_Event
+    {
+        void add_NewBorderColor(__CDG_NewBorderColorEventHandler handler);
+        void remove_NewBorderColor(__CDG_NewBorderColorEventHandler handler);
+        void add_ScreenMouseUp(__CDG_ScreenMouseUpEventHandler handler);
+        void remove_ScreenMouseUp(__CDG_ScreenMouseUpEventHandler handler);
+        void add_FileLoaded(__CDG_FileLoadedEventHandler handler);
+        void remove_FileLoaded(__CDG_FileLoadedEventHandler handler);
+        void add_FilePlayingStopped(__CDG_FilePlayingStoppedEventHandler handler);
+        void remove_FilePlayingStopped(__CDG_FilePlayingStoppedEventHandler handler);
+        void add_FilePlayingPaused(__CDG_FilePlayingPausedEventHandler handler);
+        void remove_FilePlayingPaused(__CDG_FilePlayingPausedEventHandler handler);
+        void add_FilePlayingEnded(__CDG_FilePlayingEndedEventHandler handler);
+        void remove_FilePlayingEnded(__CDG_FilePlayingEndedEventHandler handler);
+        void add_DoubleClick(__CDG_DoubleClickEventHandler handler);
+        void remove_DoubleClick(__CDG_DoubleClickEventHandler handler);
+    }
+
+    [ComEventInterface(typeof(__CDGProcessor), typeof(__CDGProcessor_EventProvider)), ComVisible(false)]
+    public interface __CDGProcessor_Event
+    {
+        void add_NewBorderColor(__CDGProcessor_NewBorderColorEventHandler handler);
+        void remove_NewBorderColor(__CDGProcessor_NewBorderColorEventHandler handler);
+        void add_ScreenMouseUp(__CDGProcessor_ScreenMouseUpEventHandler handler);
+        void remove_ScreenMouseUp(__CDGProcessor_ScreenMouseUpEventHandler handler);
+        void add_FileLoaded(__CDGProcessor_FileLoadedEventHandler handler);
+        void remove_FileLoaded(__CDGProcessor_FileLoadedEventHandler handler);
+        void add_FilePlayingStopped(__CDGProcessor_FilePlayingStoppedEventHandler handler);
+        void remove_FilePlayingStopped(__CDGProcessor_FilePlayingStoppedEventHandler handler);
+        void add_FilePlayingPaused(__CDGProcessor_FilePlayingPausedEventHandler handler);
+        void remove_FilePlayingPaused(__CDGProcessor_FilePlayingPausedEventHandler handler);
+        void add_FilePlayingEnded(__CDGProcessor_FilePlayingEndedEventHandler handler);
+        void remove_FilePlayingEnded(__CDGProcessor_FilePlayingEndedEventHandler handler);
+    }
 }

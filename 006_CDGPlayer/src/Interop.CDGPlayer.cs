@@ -575,6 +575,25 @@ namespace CDGPlayer {
         }
         
         /// <summary>
+        /// Unadvises every helper still in the list and releases the connection point. The fields
+        /// are cleared, so a second call finds nothing to do.
+        /// </summary>
+        private void Finalize() {
+            lock (this) {
+                if ((this.m_ConnectionPoint == null)) {
+                    return;
+                }
+                foreach (CDGPlayer.__CDG_SinkHelper helper in this.m_aEventSinkHelpers) {
+                    this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+                }
+                System.Runtime.InteropServices.UCOMIConnectionPoint connectionPoint = this.m_ConnectionPoint;
+                this.m_ConnectionPoint = null;
+                this.m_aEventSinkHelpers = null;
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(connectionPoint);
+            }
+        }
+        
+        /// <summary>
         /// Runs Finalize now and then suppresses the later finalizer call, so that cleanup runs
         /// only once.
         /// </summary>
@@ -1024,6 +1043,25 @@ namespace CDGPlayer {
         }
         
         /// <summary>
+        /// Unadvises every helper still in the list and releases the connection point. The fields
+        /// are cleared, so a second call finds nothing to do.
+        /// </summary>
+        private void Finalize() {
+            lock (this) {
+                if ((this.m_ConnectionPoint == null)) {
+                    return;
+                }
+                foreach (CDGPlayer.__CDGProcessor_SinkHelper helper in this.m_aEventSinkHelpers) {
+                    this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+                }
+                System.Runtime.InteropServices.UCOMIConnectionPoint connectionPoint = this.m_ConnectionPoint;
+                this.m_ConnectionPoint = null;
+                this.m_aEventSinkHelpers = null;
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(connectionPoint);
+            }
+        }
+        
+        /// <summary>
         /// Runs Finalize directly, then suppresses the finalizer so it does not run a second time.
         /// </summary>
         public void Dispose() {
@@ -1044,6 +1082,48 @@ namespace CDGPlayer {
     [ClassInterface(ClassInterfaceType.None)]
     [ComSourceInterfaces("CDGPlayer.__CDG\0\0")]
     public class CDGClass : _CDG, CDG, __CDG_Event {
+        
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        [SpecialName]
+        public virtual extern void _VtblGap7_482();
+        
+        [DispId(1745027072)]
+        public virtual extern short RefreshRate { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        
+        [DispId(1745027073)]
+        public virtual extern bool StretchDisplay { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        
+        [DispId(1745027074)]
+        public virtual extern string Zimbar { [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void add_NewBorderColor(__CDG_NewBorderColorEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void remove_NewBorderColor(__CDG_NewBorderColorEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void add_ScreenMouseUp(__CDG_ScreenMouseUpEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void remove_ScreenMouseUp(__CDG_ScreenMouseUpEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void add_FileLoaded(__CDG_FileLoadedEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void remove_FileLoaded(__CDG_FileLoadedEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void add_FilePlayingStopped(__CDG_FilePlayingStoppedEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void remove_FilePlayingStopped(__CDG_FilePlayingStoppedEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void add_FilePlayingPaused(__CDG_FilePlayingPausedEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void remove_FilePlayingPaused(__CDG_FilePlayingPausedEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void add_FilePlayingEnded(__CDG_FilePlayingEndedEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void remove_FilePlayingEnded(__CDG_FilePlayingEndedEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void add_DoubleClick(__CDG_DoubleClickEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void remove_DoubleClick(__CDG_DoubleClickEventHandler handler);
         
         /// <summary>
         /// InternalCall with extern means there is no managed body: the runtime forwards the call

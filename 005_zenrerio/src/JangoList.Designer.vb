@@ -1,7 +1,7 @@
 Imports jButton.jButton
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class CaltedorList
+Partial Class JangoList
     Inherits System.Windows.Forms.UserControl
 
     'UserControl overrides dispose to clean up the component list.
@@ -26,7 +26,7 @@ Partial Class CaltedorList
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(CaltedorList))
+        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(JangoList))
         Me.ScrollBar1 = New System.Windows.Forms.VScrollBar
         Me.PlayButton = New jButton.jButton
         Me.linkEmptyMessage = New System.Windows.Forms.LinkLabel
@@ -76,7 +76,7 @@ Partial Class CaltedorList
         Me.Controls.Add(Me.linkEmptyMessage)
         Me.Controls.Add(Me.PlayButton)
         Me.Controls.Add(Me.ScrollBar1)
-        Me.Name = "CaltedorList"
+        Me.Name = "JangoList"
         Me.Size = New System.Drawing.Size(288, 232)
         Me.ResumeLayout(False)
 

@@ -2,7 +2,7 @@ Imports System.Windows.Forms.Control
 
 Imports jButton.jButton
 
-Partial Public Class CaltedorList
+Partial Public Class JangoList
     Inherits System.Windows.Forms.UserControl
     ''' <summary>
     ''' Negative sentinel meaning no selection. Because it is below zero, it never equals a row
@@ -279,6 +279,19 @@ Partial Public Class CaltedorList
             UpdateScrollbar()
             Me.Refresh()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Sets the row's check mark, raises Checked or Unchecked with the row, and redraws the list.
+    ''' </summary>
+    Public Sub CheckItem(ByVal Index As Integer, ByVal Check As Boolean)
+        MList(Index) = Check
+        If Check Then
+            RaiseEvent Checked(Index, MList.Item(Index))
+        Else
+            RaiseEvent Unchecked(Index, MList.Item(Index))
+        End If
+        Refresh()
     End Sub
 
     Public Sub Clear()
