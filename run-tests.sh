@@ -8,7 +8,7 @@ runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tool
 mapfile -t tests < <(ls -1 ./*/tests/bin/Debug/net48/*.Tests.dll)
 status=0
 xvfb-run -a mono "$runner" "${tests[@]}" -parallel none -noappdomain | tee test-output.log || status=$?
-awk '/Total: [0-9]+,/ { gsub(",", ""); for (i = 1; i < NF; i++) { if ($i == "Total:") t += $(i+1); if ($i == "Failed:" || $i == "Errors:") f += $(i+1) } }
+awk '/Total: +[0-9]+,/ { gsub(",", ""); for (i = 1; i < NF; i++) { if ($i == "Total:") t += $(i+1); if ($i == "Failed:" || $i == "Errors:") f += $(i+1) } }
      END { printf "xunit: %d passed, %d failed\n", t - f, f }' test-output.log
 rm -f test-output.log
 exit $status
