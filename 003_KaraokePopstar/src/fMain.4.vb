@@ -685,6 +685,9 @@ Partial Public Class fMain
         ' and nothing is playing.
         If fileGetter.ShowDialog = DialogResult.OK Then
             newTrackId = Core.AddFileToDatabase(fileGetter.FileName)
+        End If
+        ' AddFileToDatabase returns 0 when it added nothing, having said why, so nothing is queued.
+        If newTrackId <> 0 Then
             Core.AddToPlayList(newTrackId)
             Me.UI_FindTextChanged()
             MsgBox("Your selection has been added to the Selected Tracks list", MsgBoxStyle.Information)

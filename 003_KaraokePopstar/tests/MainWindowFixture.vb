@@ -18,7 +18,7 @@ Public Class MainWindowFixture
     Public ReadOnly Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "karaoke-" & Guid.NewGuid().ToString("N"))
     Public ReadOnly Messages As New List(Of String)
     ''' <summary>
-    ''' True answers OK or Yes, False answers Cancel or No.
+    ''' True answers OK or Yes, False answers Cancel or No; a box with OK alone is always answered OK.
     ''' </summary>
     Public AnswerYes As Boolean = True
     ''' <summary>
@@ -29,7 +29,7 @@ Public Class MainWindowFixture
 
     Private ReadOnly SavedTrial As Byte()
     Private ReadOnly Handled As New HashSet(Of Form)
-    Private WithEvents Watcher As New Timer With {.Interval = 50}
+    Private WithEvents Watcher As Timer
 
     Public Sub New()
         If IO.File.Exists(TrialFile) Then SavedTrial = IO.File.ReadAllBytes(TrialFile)
@@ -37,21 +37,25 @@ Public Class MainWindowFixture
         IO.File.Copy(IO.Path.Combine(ProgramFolder, "empty.vdb"), IO.Path.Combine(ProgramFolder, "karaokedb.vdb"), True)
         IO.File.Delete(SettingsFile)
         IO.Directory.CreateDirectory(Folder)
-        Watcher.Start()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If Window IsNot Nothing Then Window.Dispose()
-        Watcher.Dispose()
+        If Watcher IsNot Nothing Then Watcher.Dispose()
         IO.File.Delete(TrialFile)
         If SavedTrial IsNot Nothing Then IO.File.WriteAllBytes(TrialFile, SavedTrial)
         IO.Directory.Delete(Folder, True)
     End Sub
 
     ''' <summary>
-    ''' Opens the main window and lets its load and first trial check run.
+    ''' Opens the main window and lets its load and first trial check run. The dialog watcher starts
+    ''' here, on the thread that runs the test and its message loops.
     ''' </summary>
     Public Function Open() As fMain
+        If Watcher Is Nothing Then
+            Watcher = New Timer With {.Interval = 50}
+            Watcher.Start()
+        End If
         Window = New fMain
         Window.Show()
         Pump(800)
@@ -138,13 +142,14 @@ Public Class MainWindowFixture
             If TypeName = "MessageBoxForm" Then
                 Handled.Add(Dialog)
                 Messages.Add(Field(Of String)(Dialog, "msgbox_text"))
-                Dim Answers As DialogResult() = If(AnswerYes, {DialogResult.OK, DialogResult.Yes}, {DialogResult.Cancel, DialogResult.No})
-                For Each Choice As Button In Field(Of Button())(Dialog, "buttons")
-                    If Choice IsNot Nothing AndAlso Answers.Contains(Choice.DialogResult) Then
-                        Dialog.DialogResult = Choice.DialogResult
-                        Exit For
-                    End If
-                Next
+                Select Case Field(Of MessageBoxButtons)(Dialog, "msgbox_buttons")
+                    Case MessageBoxButtons.OK
+                        Dialog.DialogResult = DialogResult.OK
+                    Case MessageBoxButtons.OKCancel
+                        Dialog.DialogResult = If(AnswerYes, DialogResult.OK, DialogResult.Cancel)
+                    Case Else
+                        Dialog.DialogResult = If(AnswerYes, DialogResult.Yes, DialogResult.No)
+                End Select
             ElseIf OnDialog.ContainsKey(TypeName) AndAlso Dialog.Visible Then
                 Handled.Add(Dialog)
                 Dim Act As Action(Of Form) = OnDialog(TypeName)
