@@ -282,8 +282,8 @@ Partial Public Class fMain
             ' Both lists are updated only after the database edit succeeds, and the playlist row
             ' takes its checked state from JangoList1.
             If Core.EditRecord(Me.InformationPanel_TrackID, updatedRecord) Then
-                Me.JangoList1.EditItem(Me.InformationPanel_TrackID, updatedRecord.mTitle, updatedRecord.mArtist, Me.JangoList1.MList.Item(Me.InformationPanel_TrackID).Checked, True)
-                Me.JangoPlayList.EditItem(Me.InformationPanel_TrackID, updatedRecord.mTitle, updatedRecord.mArtist, Me.JangoList1.MList.Item(Me.InformationPanel_TrackID).Checked, True)
+                Me.JangoList1.EditItem(Me.InformationPanel_TrackID, updatedRecord.mTitle, updatedRecord.mArtist, Me.JangoList1.MList.Item(Me.JangoList1.MList.GetIndex(Me.InformationPanel_TrackID)).Checked, True)
+                Me.JangoPlayList.EditItem(Me.InformationPanel_TrackID, updatedRecord.mTitle, updatedRecord.mArtist, Me.JangoList1.MList.Item(Me.JangoList1.MList.GetIndex(Me.InformationPanel_TrackID)).Checked, True)
                 MsgBox("The selected track information has been updated.", MsgBoxStyle.Information, "Update track information")
             End If
         End If

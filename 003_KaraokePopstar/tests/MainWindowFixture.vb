@@ -40,6 +40,7 @@ Public Class MainWindowFixture
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        StopQueue()
         If Window IsNot Nothing Then Window.Dispose()
         If Watcher IsNot Nothing Then Watcher.Dispose()
         IO.File.Delete(TrialFile)
@@ -52,6 +53,7 @@ Public Class MainWindowFixture
     ''' here, on the thread that runs the test and its message loops.
     ''' </summary>
     Public Function Open() As fMain
+        StopQueue()
         If Watcher Is Nothing Then
             Watcher = New Timer With {.Interval = 50}
             Watcher.Start()
@@ -61,6 +63,16 @@ Public Class MainWindowFixture
         Pump(800)
         Return Window
     End Function
+
+    ''' <summary>
+    ''' Stops the queue timers of the window the test is done with; in the program they end with it.
+    ''' </summary>
+    Private Sub StopQueue()
+        If Window Is Nothing Then Return
+        For Each Name As String In {"PlayNextTimer", "PlayCountdownTimer"}
+            CType(GetType(cMain).GetProperty(Name, Flags).GetValue(Core), Timer).Dispose()
+        Next
+    End Sub
 
     Public ReadOnly Property Core() As cMain
         Get
@@ -119,6 +131,26 @@ Public Class MainWindowFixture
 
     Public Shared Sub PressKey(ByVal Target As Control, ByVal Key As Keys)
         Raise(Target, "OnKeyDown", New KeyEventArgs(Key))
+    End Sub
+
+    ''' <summary>
+    ''' Puts the xdg-open stand-in on PATH and returns the file where it records the addresses it is
+    ''' given.
+    ''' </summary>
+    Public Function RecordHandOvers() As String
+        Dim StandIn As String = IO.Path.GetFullPath(IO.Path.Combine(ProgramFolder, "..", "..", "..", "..", "..", "stubs", "xdg-open"))
+        Environment.SetEnvironmentVariable("PATH", StandIn & IO.Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
+        Dim Log As String = IO.Path.Combine(Folder, "xdg-open.log")
+        Environment.SetEnvironmentVariable("XDG_OPEN_LOG", Log)
+        Return Log
+    End Function
+
+    ''' <summary>
+    ''' Sets the trial's start date in the trial file, encoded by the program's own code.
+    ''' </summary>
+    Public Shared Sub SetTrialStart(ByVal Start As Date)
+        Dim Encoded As Object = GetType(Mimbari).GetMethod("Vorlon", Flags).Invoke(New Mimbari, {CStr(Start.ToFileTime())})
+        Call New cIniFile().WriteINI(TrialFile, "DKey", CStr(Encoded))
     End Sub
 
     Public Shared Function Field(Of T)(ByVal Target As Object, ByVal Name As String) As T
