@@ -769,6 +769,9 @@ Partial Public Class fMain
         Me.pnlSelectedTracks.Dock = System.Windows.Forms.DockStyle.Fill
         Me.pnlAllTracks.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Splitter1.Dock = System.Windows.Forms.DockStyle.Left
+        ' Windows Forms keeps a splitter's thickness when it is docked to a side, Mono keeps its old
+        ' length, which would push the right panel out of the window.
+        Me.Splitter1.Width = 4
         Me.pnlRight.Dock = System.Windows.Forms.DockStyle.Fill
         Me.pnlCover.Dock = System.Windows.Forms.DockStyle.Fill
         Me.PnlVideo.Dock = System.Windows.Forms.DockStyle.Fill

@@ -16,6 +16,7 @@ Public Class StartTests
         Assert.True(Fixture.Core.DataConnected)
         Assert.Equal("Karaoke Popstar - Trial (30 Days Remaining)", Window.Text)
         Assert.True(Window.mnuHelpPurchase.Visible)
+        Assert.True(Window.pnlRight.Right <= Window.ClientSize.Width AndAlso Window.pnlRight.Width > Window.pnlLeft.Width, Window.pnlRight.Bounds.ToString())
         Assert.Equal("Page 1 of 1", Window.lblPage.Text)
         Assert.True(Window.JangoList1.EmptyList.Visible)
         Assert.Empty(Fixture.Messages)
