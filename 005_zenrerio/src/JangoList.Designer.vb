@@ -70,7 +70,7 @@ Partial Class JangoList
         Me.linkEmptyMessage.Text = "This list is empty."
         Me.linkEmptyMessage.Visible = False
         '
-        'CaltedorList
+        'JangoList
         '
         Me.BackColor = System.Drawing.Color.DimGray
         Me.Controls.Add(Me.linkEmptyMessage)
