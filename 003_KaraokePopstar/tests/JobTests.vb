@@ -22,13 +22,6 @@ Public Class JobTests
         AddHandler Ui.Core.JangoList_Clear, Sub() Listed.Clear()
     End Sub
 
-    ''' <summary>
-    ''' Adds a track to the database the way a scan does, and returns its ID.
-    ''' </summary>
-    Private Function AddTrack(ByVal Name As String, Optional ByVal Packets As Integer = 3000) As Integer
-        Return Ui.Core.AddFileToDatabase(Ui.MakeTrack(Name, Packets))
-    End Function
-
     Private Function Column(ByVal TrackID As Integer, ByVal Name As String) As String
         Return Ui.Core.DBR.GetRecords("tracks", "ID = " & TrackID)(1, Name)
     End Function
@@ -134,9 +127,9 @@ Public Class JobTests
     <Fact>
     Public Sub SortByReordersTheListAndExitSavesItForTheNextStart()
         Open()
-        Dim Believe As Integer = AddTrack("Cher - Believe", 30)
-        Dim Mandy As Integer = AddTrack("Barry Manilow - Mandy", 30)
-        Dim Angie As Integer = AddTrack("Rolling Stones - Angie", 30)
+        Dim Believe As Integer = Ui.AddTrack("Cher - Believe", 30)
+        Dim Mandy As Integer = Ui.AddTrack("Barry Manilow - Mandy", 30)
+        Dim Angie As Integer = Ui.AddTrack("Rolling Stones - Angie", 30)
         For Each Added As Integer() In {New Integer() {Believe, 3}, New Integer() {Mandy, 1}, New Integer() {Angie, 2}}
             Ui.Core.DBR.SubmitDataChange("DateAdded", "12/0" & Added(1) & "/2026 10:00:00")
             Ui.Core.DBR.EditRecord("tracks", "ID = " & Added(0))
@@ -167,8 +160,8 @@ Public Class JobTests
     Public Sub ChosenTracksAreQueuedAndStartAndDeleteRemovesThemFromTheQueue()
         Open()
         Ui.Core.CountDownDelay = 0
-        Dim First As Integer = AddTrack("Cher - Believe")
-        Dim Second As Integer = AddTrack("Barry Manilow - Mandy")
+        Dim First As Integer = Ui.AddTrack("Cher - Believe")
+        Dim Second As Integer = Ui.AddTrack("Barry Manilow - Mandy")
 
         ShowRow(Window.JangoList1, First)
         Fixture.Click(Window.JangoList1.SelectButton)
@@ -197,7 +190,7 @@ Public Class JobTests
     Public Sub PlayerButtonsPlayPauseStopSkipAndFollowTheQueueToItsEnd()
         Open()
         Ui.Core.CountDownDelay = 0
-        For Each Track As Integer In {AddTrack("Cher - Believe"), AddTrack("Barry Manilow - Mandy", 60), AddTrack("Rolling Stones - Angie", 60)}
+        For Each Track As Integer In {Ui.AddTrack("Cher - Believe"), Ui.AddTrack("Barry Manilow - Mandy", 60), Ui.AddTrack("Rolling Stones - Angie", 60)}
             Ui.Core.AddToPlayList(Track)
         Next
         Ui.Core.PlayNextTrack()
@@ -227,8 +220,8 @@ Public Class JobTests
     <Fact>
     Public Sub TrackInformationUpdatesAndDeletesTheSelectedTrack()
         Open()
-        AddTrack("Barry Manilow - Mandy", 30)
-        Dim TrackID As Integer = AddTrack("Cher - Believe", 30)
+        Ui.AddTrack("Barry Manilow - Mandy", 30)
+        Dim TrackID As Integer = Ui.AddTrack("Cher - Believe", 30)
         ShowRow(Window.JangoList1, TrackID)
         Window.JangoList1.MList(0) = True
         Window.mnuViewData.PerformClick()
@@ -252,9 +245,9 @@ Public Class JobTests
     <Fact>
     Public Sub TracksRemoveAndRemoveAllTakeTracksOutOfTheDatabase()
         Open()
-        AddTrack("Barry Manilow - Mandy", 30)
-        AddTrack("Rolling Stones - Angie", 30)
-        ShowRow(Window.JangoList1, AddTrack("Cher - Believe", 30))
+        Ui.AddTrack("Barry Manilow - Mandy", 30)
+        Ui.AddTrack("Rolling Stones - Angie", 30)
+        ShowRow(Window.JangoList1, Ui.AddTrack("Cher - Believe", 30))
 
         Window.mnuTracksRemove.PerformClick()
         Assert.Equal(2, Ui.Core.DBR.FindRecordCount("tracks", ""))

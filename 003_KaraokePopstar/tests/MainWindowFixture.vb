@@ -112,6 +112,13 @@ Public Class MainWindowFixture
     End Function
 
     ''' <summary>
+    ''' Adds a track to the database the way File > Open does, and returns its ID.
+    ''' </summary>
+    Public Function AddTrack(ByVal Name As String, Optional ByVal Packets As Integer = 3000) As Integer
+        Return Core.AddFileToDatabase(MakeTrack(Name, Packets))
+    End Function
+
+    ''' <summary>
     ''' Raises a control's Click, KeyDown or other protected event handler the way the window system
     ''' would.
     ''' </summary>

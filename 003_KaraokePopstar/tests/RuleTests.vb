@@ -28,7 +28,7 @@ Public Class RuleTests
     End Function
 
     Private Function Queue(ByVal Core As cMain, ByVal ParamArray Names As String()) As Integer()
-        Dim IDs As Integer() = Names.Select(Function(Name) Core.AddFileToDatabase(Ui.MakeTrack(Name, 3000))).ToArray()
+        Dim IDs As Integer() = Names.Select(Function(Name) Ui.AddTrack(Name)).ToArray()
         For Each ID As Integer In IDs
             Core.AddToPlayList(ID)
         Next
@@ -131,7 +131,7 @@ Public Class RuleTests
     <Fact>
     Public Sub PlayCountStartsFromAnEmptyCount()
         Dim Core As cMain = Me.Core()
-        Dim TrackID As Integer = Core.AddFileToDatabase(Ui.MakeTrack("Cher - Believe", 30))
+        Dim TrackID As Integer = Ui.AddTrack("Cher - Believe", 30)
         Dim PlayCount As Func(Of String) = Function() Core.DBR.GetRecords("tracks", "ID = " & TrackID)(1, "PlayCount")
 
         Assert.Equal("", PlayCount())
