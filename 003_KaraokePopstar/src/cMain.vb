@@ -515,14 +515,15 @@ Public Class cMain
     End Sub
 
     ''' <summary>
-    ''' The finished track is the queue head, so it is popped here. The timer then starts the next
-    ''' track on a tick once IsPlaying is false.
+    ''' The finished track is the queue head, so it is popped here. Track_Finished is raised before
+    ''' the current track is cleared, so its handler still sees the finished track. The timer then
+    ''' starts the next track on a tick once IsPlaying is false.
     ''' </summary>
     Private Sub Player_TrackFinished() Handles Player.TrackFinished
         m_IsPlaying = False
         Me.PlayList.Pop()
-        ClearCurrentTrack()
         RaiseEvent Track_Finished()
+        ClearCurrentTrack()
 
         Me.PlayNextTimer.Enabled = True
     End Sub

@@ -127,7 +127,8 @@ Partial Public Class fMain
 
     ''' <summary>
     ''' Reads Core.CurrentTrack.mID, so it relies on Core still holding the finished track when this
-    ''' event fires; the track's row is unchecked and the status text refreshed for the next one.
+    ''' event fires; the track's row is unchecked and the status text refreshed. It goes blank when
+    ''' PlayNextTrack finds the queue empty; Track_Loaded shows the next track.
     ''' </summary>
     Private Sub Core_Track_Finished() Handles Core.Track_Finished
         LogThis("Core_Track_Finished")

@@ -130,9 +130,9 @@ Public Class JobTests
         Dim Believe As Integer = Ui.AddTrack("Cher - Believe", 30)
         Dim Mandy As Integer = Ui.AddTrack("Barry Manilow - Mandy", 30)
         Dim Angie As Integer = Ui.AddTrack("Rolling Stones - Angie", 30)
-        For Each Added As Integer() In {New Integer() {Believe, 3}, New Integer() {Mandy, 1}, New Integer() {Angie, 2}}
-            Ui.Core.DBR.SubmitDataChange("DateAdded", "12/0" & Added(1) & "/2026 10:00:00")
-            Ui.Core.DBR.EditRecord("tracks", "ID = " & Added(0))
+        For Each Added As KeyValuePair(Of Integer, String) In New Dictionary(Of Integer, String) From {{Believe, "01/02/2027 10:00:00"}, {Mandy, "12/01/2026 10:00:00"}, {Angie, "12/31/2026 10:00:00"}}
+            Ui.Core.DBR.SubmitDataChange("DateAdded", Added.Value)
+            Ui.Core.DBR.EditRecord("tracks", "ID = " & Added.Key)
         Next
         Ui.Core.IncrementPlayCount(Mandy)
         Ui.Core.IncrementPlayCount(Mandy)
@@ -184,6 +184,19 @@ Public Class JobTests
         Assert.Equal(0, Ui.Core.PlayListCount)
         Assert.False(Ui.Core.IsPlaying)
         Assert.False(PlayerShown())
+    End Sub
+
+    <Fact>
+    Public Sub AFinishedTrackIsUncheckedAndTheNextStaysChecked()
+        Open()
+        Ui.Core.CountDownDelay = 0
+        For Each Track As Integer In {Ui.AddTrack("Cher - Believe", 60), Ui.AddTrack("Barry Manilow - Mandy")}
+            ShowRow(Window.JangoList1, Track)
+            Fixture.Click(Window.JangoList1.SelectButton)
+        Next
+
+        Assert.True(Fixture.WaitFor(Function() Ui.Core.PlayListCount = 1, 3000))
+        Assert.Equal({False, True}, {Window.JangoList1.MList(0), Window.JangoList1.MList(1)})
     End Sub
 
     <Fact>

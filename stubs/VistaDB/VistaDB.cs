@@ -8,6 +8,7 @@ namespace VistaDB
 {
     using System;
     using System.Data;
+    using System.Globalization;
     using System.IO;
     using Mono.Data.Sqlite;
 
@@ -61,6 +62,29 @@ namespace VistaDB
         internal static void Run(Action work)
         {
             Run(() => { work(); return 0; });
+        }
+    }
+
+    /// <summary>
+    /// VistaDB keeps a date column typed and orders it by date; SQLite keeps the program's
+    /// "MM/dd/yyyy HH:mm:ss" text, so a column declared COLLATE DATETEXT (DateAdded in the shipped
+    /// database) orders by the date that text names, read as the program writes it, in the current
+    /// culture. Text that names no date orders first. Mono.Data.Sqlite finds the collation by its
+    /// attribute in the loaded assemblies when it opens its first connection.
+    /// </summary>
+    [SqliteFunction(Name = "DATETEXT", FuncType = FunctionType.Collation)]
+    public class DateTextCollation : SqliteFunction
+    {
+        public override int Compare(string param1, string param2)
+        {
+            return Parse(param1).CompareTo(Parse(param2));
+        }
+
+        private static DateTime Parse(string text)
+        {
+            DateTime date;
+            DateTime.TryParseExact(text, "MM/dd/yyyy HH:mm:ss", CultureInfo.CurrentCulture, DateTimeStyles.None, out date);
+            return date;
         }
     }
 
