@@ -146,7 +146,7 @@ namespace jButton {
 			if ((ImagePressed != null)) {
 				// Draws unscaled at 0,0 on the control surface, so a picture larger than the
 				// control is clipped and a smaller one leaves the rest of the surface as it was.
-				this.CreateGraphics().DrawImageUnscaled(ImagePressed, 0, 0);
+				using (Graphics g = this.CreateGraphics()) g.DrawImageUnscaled(ImagePressed, 0, 0);
 			}//End If
 			m_ImageMode = ImageModeOptions.Pressed;
 		}//End Sub
@@ -158,7 +158,7 @@ namespace jButton {
 		private void RaiseButton()
 		{
 			if ((ImageRaised != null)) {
-				this.CreateGraphics().DrawImageUnscaled(ImageRaised, 0, 0);
+				using (Graphics g = this.CreateGraphics()) g.DrawImageUnscaled(ImageRaised, 0, 0);
 			}
 			m_ImageMode = ImageModeOptions.Raised;
 		}//End Sub
@@ -170,7 +170,7 @@ namespace jButton {
 		private void RestoreButton()
 		{
 			if ((ImageFlat != null)) {
-				this.CreateGraphics().DrawImageUnscaled(ImageFlat, 0, 0);
+				using (Graphics g = this.CreateGraphics()) g.DrawImageUnscaled(ImageFlat, 0, 0);
 			}
 			m_ImageMode = ImageModeOptions.Flat;
 		}//End Sub
@@ -202,22 +202,22 @@ namespace jButton {
 			switch (ImageMode) {
 				case ImageModeOptions.Flat:
 					if ((ImageFlat != null)) {
-						this.CreateGraphics().DrawImageUnscaled(ImageFlat, 0, 0);
+						using (Graphics g = this.CreateGraphics()) g.DrawImageUnscaled(ImageFlat, 0, 0);
 					} //End If
 					break;
 				case ImageModeOptions.Pressed:
 					if ((ImagePressed != null)) {
-						this.CreateGraphics().DrawImageUnscaled(ImagePressed, 0, 0);
+						using (Graphics g = this.CreateGraphics()) g.DrawImageUnscaled(ImagePressed, 0, 0);
 					} //End If
 					break;
 				case ImageModeOptions.Raised:
 					if ((ImageRaised != null)) {
-						this.CreateGraphics().DrawImageUnscaled(ImageRaised, 0, 0);
+						using (Graphics g = this.CreateGraphics()) g.DrawImageUnscaled(ImageRaised, 0, 0);
 					} //End If
 					break;
 				case ImageModeOptions.Disabled:
 					if ((ImageDisabled != null)) {
-						this.CreateGraphics().DrawImageUnscaled(ImageDisabled, 0, 0);
+						using (Graphics g = this.CreateGraphics()) g.DrawImageUnscaled(ImageDisabled, 0, 0);
 					} //End If
 					break;
 			}//End Select
@@ -266,12 +266,12 @@ namespace jButton {
 			// mouse move switches it to Raised.
 			if (this.Enabled == true) {
 				if ((ImageFlat != null)) {
-					this.CreateGraphics().DrawImageUnscaled(ImageFlat, 0, 0);
+					using (Graphics g = this.CreateGraphics()) g.DrawImageUnscaled(ImageFlat, 0, 0);
 				} //End If
 				m_ImageMode = ImageModeOptions.Flat;
 			} else {
 				if ((ImageDisabled != null)) {
-					this.CreateGraphics().DrawImageUnscaled(ImageDisabled, 0, 0);
+					using (Graphics g = this.CreateGraphics()) g.DrawImageUnscaled(ImageDisabled, 0, 0);
 				} //End If
 				m_ImageMode = ImageModeOptions.Disabled;
 			}//End If

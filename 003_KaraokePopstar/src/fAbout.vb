@@ -53,7 +53,9 @@ Public Class fAbout
             ypos = 0
         End If
         ' LogoImage must already be set by Load, because every Paint draws it.
-        Me.CreateGraphics().DrawImage(LogoImage, xpos, ypos)
+        Using g As Graphics = Me.CreateGraphics()
+            g.DrawImage(LogoImage, xpos, ypos)
+        End Using
 
     End Sub
 

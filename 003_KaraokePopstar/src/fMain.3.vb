@@ -115,13 +115,15 @@ Partial Public Class fMain
         ' 30 put them at y = 35.
         Dim iTop As Integer = Ctl.Top + Ctl.Height + 1
 
-        '' Paint a white line behind the tab
-        Ctl.Parent.CreateGraphics.DrawLine(New System.Drawing.Pen(Color.White, 2), _
-            0, iTop, Ctl.Parent.Width, iTop)
+        Using g As Graphics = Ctl.Parent.CreateGraphics
+            '' Paint a white line behind the tab
+            g.DrawLine(New System.Drawing.Pen(Color.White, 2), _
+                0, iTop, Ctl.Parent.Width, iTop)
 
-        '' Paint a blue line under the selected tab
-        Ctl.Parent.CreateGraphics.DrawLine(New System.Drawing.Pen(ColorBlue, 2), _
-            Ctl.Left + iOffset, iTop, Ctl.Left + Ctl.Width - iOffset, iTop)
+            '' Paint a blue line under the selected tab
+            g.DrawLine(New System.Drawing.Pen(ColorBlue, 2), _
+                Ctl.Left + iOffset, iTop, Ctl.Left + Ctl.Width - iOffset, iTop)
+        End Using
 
     End Sub
     ''' <summary>
@@ -184,6 +186,7 @@ Partial Public Class fMain
         ' iHeight 23 give 300 - 11.5 = 288.5, which rounds to 288.
         iLeft = TB.Left - iHeight / 2 + TB.Width
         g.FillEllipse(MySolidBrush, iLeft, iTop, iDiameter, iWidth)
+        g.Dispose()
 
         ' The rectangle bridges the two ellipses across the box's width. With Height 20 it starts
         ' 3 px above the box and is 26 px tall, ending 3 px below the box's bottom.
@@ -193,18 +196,21 @@ Partial Public Class fMain
         MyRect.Height = TB.Height + 4 + 2
         MyRect.Width = TB.Width
 
-        TB.Parent.CreateGraphics.FillRectangle(New SolidBrush(TB.BackColor), MyRect)
+        ' Fresh graphics without the ellipses' smoothing.
+        g = TB.Parent.CreateGraphics
+        g.FillRectangle(New SolidBrush(TB.BackColor), MyRect)
 
         ' These trim lines are drawn last so they sit over the fill. Each extends one pixel past
         ' both sides, first along the rectangle's top row.
-        TB.Parent.CreateGraphics.DrawLine(New System.Drawing.Pen(TB.Parent.BackColor), _
+        g.DrawLine(New System.Drawing.Pen(TB.Parent.BackColor), _
             MyRect.X - 1, MyRect.Y, MyRect.X + MyRect.Width + 1, MyRect.Y)
 
 
         ' The second trim line runs along the rectangle's last row, at Y + Height - 1.
-        TB.Parent.CreateGraphics.DrawLine(New System.Drawing.Pen(TB.Parent.BackColor), _
+        g.DrawLine(New System.Drawing.Pen(TB.Parent.BackColor), _
             MyRect.X - 1, MyRect.Y + MyRect.Height - 1, _
             MyRect.X + MyRect.Width + 1, MyRect.Y + MyRect.Height - 1)
+        g.Dispose()
 
     End Sub
     ''' <summary>
@@ -599,7 +605,9 @@ Partial Public Class fMain
 
         ' Text is measured with the label's current font, so the label is sized to fit its text
         ' exactly.
-        sz = Me.CreateGraphics.MeasureString(lblFind.Text, lblFind.Font)
+        Using g As Graphics = Me.CreateGraphics
+            sz = g.MeasureString(lblFind.Text, lblFind.Font)
+        End Using
 
         With lblFind
             .Top = iHGap
@@ -623,7 +631,9 @@ Partial Public Class fMain
 
         ' sz now holds rbArtist's text size. rbTitle reuses it, so both radio buttons get the same
         ' width, 20 px wider than the Artist text.
-        sz = Me.CreateGraphics.MeasureString(rbArtist.Text, rbArtist.Font)
+        Using g As Graphics = Me.CreateGraphics
+            sz = g.MeasureString(rbArtist.Text, rbArtist.Font)
+        End Using
 
         With rbArtist
             .Top = tbFind.Top + tbFind.Height + 4
@@ -656,7 +666,9 @@ Partial Public Class fMain
         Dim iTop As Integer
         Dim sz As New System.Drawing.SizeF
 
-        sz = Me.CreateGraphics.MeasureString(StatusText.Text, StatusText.Font)
+        Using g As Graphics = Me.CreateGraphics
+            sz = g.MeasureString(StatusText.Text, StatusText.Font)
+        End Using
 
         If JbtnNext.Height > sz.Height Then
             iIconHeight = JbtnNext.Height

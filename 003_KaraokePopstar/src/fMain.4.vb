@@ -104,7 +104,9 @@ Partial Public Class fMain
     ''' </summary>
     Private Sub Position_PageNavControls()
         Dim textSize As New SizeF
-        textSize = Me.CreateGraphics.MeasureString(Me.lblPage.Text, Me.lblPage.Font)
+        Using g As Graphics = Me.CreateGraphics
+            textSize = g.MeasureString(Me.lblPage.Text, Me.lblPage.Font)
+        End Using
 
         Dim ImageHeight As Integer
         If Me.jbtnPrevPage.Height > textSize.Height Then
@@ -530,7 +532,9 @@ Partial Public Class fMain
 
         ' The logo is drawn straight onto the panel surface, so it is lost on the next repaint
         ' unless this runs again.
-        Me.pnlCover.CreateGraphics().DrawImage(LogoImage, xPos, yPos)
+        Using g As Graphics = Me.pnlCover.CreateGraphics()
+            g.DrawImage(LogoImage, xPos, yPos)
+        End Using
     End Sub
 
     ''' <summary>
@@ -614,7 +618,9 @@ Partial Public Class fMain
     Private Sub UI_PanelCoverResize()
         ' A black frame is drawn along the cover's edges, then Refresh invalidates the panel so it
         ' repaints at its new size.
-        Me.pnlCover.CreateGraphics().DrawRectangle(New Pen(Color.Black), 0, 0, Me.pnlCover.Width, Me.pnlCover.Height)
+        Using g As Graphics = Me.pnlCover.CreateGraphics()
+            g.DrawRectangle(New Pen(Color.Black), 0, 0, Me.pnlCover.Width, Me.pnlCover.Height)
+        End Using
         Me.pnlCover.Refresh()
     End Sub
 
@@ -653,14 +659,18 @@ Partial Public Class fMain
         Dim BottomOfPage As Image
         BottomOfPage = Me.GetResourceImage("art_image_bottom")
         ' The bottom artwork sits at a fixed x offset of 250 pixels, whatever the panel's width.
-        Me.pnlPageNav.CreateGraphics.DrawImage(BottomOfPage, 250, 0)
+        Using g As Graphics = Me.pnlPageNav.CreateGraphics
+            g.DrawImage(BottomOfPage, 250, 0)
+        End Using
     End Sub
 
     Private Sub UI_PanelStatusPaint()
         Dim bannerWidth As Integer = 5
         ' The 5-pixel pen is centred on the top edge, so only its lower part falls inside the
         ' panel.
-        Me.pnlBottom.CreateGraphics().DrawLine(New Pen(Color.White, bannerWidth), 0, 0, Me.pnlBottom.Width, 0)
+        Using g As Graphics = Me.pnlBottom.CreateGraphics()
+            g.DrawLine(New Pen(Color.White, bannerWidth), 0, 0, Me.pnlBottom.Width, 0)
+        End Using
     End Sub
 
     Private Sub UI_PanelTabPaint()

@@ -418,7 +418,9 @@ Partial Public Class JangoList
             RectArea.Y = HeightVar
             RectArea.Width = Width
             RectArea.Height = Height - HeightVar
-            CreateGraphics.FillRectangle(New SolidBrush(BackColor), RectArea)
+            Using g As Graphics = CreateGraphics
+                g.FillRectangle(New SolidBrush(BackColor), RectArea)
+            End Using
         End If
     End Sub
 
@@ -474,7 +476,9 @@ Partial Public Class JangoList
         Point1.Y = (RowHeight * (Index - m_FirstVisibleIndex) + TopMargin)
         Point2.X = Width
         Point2.Y = Point1.Y
-        CreateGraphics.DrawLine(PenVar, Point1, Point2)
+        Using g As Graphics = CreateGraphics
+            g.DrawLine(PenVar, Point1, Point2)
+        End Using
         PenVar = Nothing
         HatchBrushVar = Nothing
     End Sub
@@ -517,14 +521,20 @@ Partial Public Class JangoList
             Dim EllipseWidth As Integer = EllipseHeight
             Dim EllipseX As Integer = Width - EllipseWidth - 2
             If ScrollBar1.Visible Then EllipseX -= ScrollBar1.Width
-            CreateGraphics.FillEllipse(Brush, EllipseX, EllipseY, EllipseWidth, EllipseHeight)
+            Using g As Graphics = CreateGraphics
+                g.FillEllipse(Brush, EllipseX, EllipseY, EllipseWidth, EllipseHeight)
+            End Using
 
             RectArea.Width = Width - (RowHeight / 2)
             If ScrollBar1.Visible Then RectArea.Width -= ScrollBar1.Width
-            CreateGraphics.FillRectangle(New SolidBrush(SelectedBackColor), RectArea)
+            Using g As Graphics = CreateGraphics
+                g.FillRectangle(New SolidBrush(SelectedBackColor), RectArea)
+            End Using
         Else
             ' Unselected rows are cleared to BackColor so a previously highlighted row is erased.
-            CreateGraphics.FillRectangle(New SolidBrush(BackColor), RectArea)
+            Using g As Graphics = CreateGraphics
+                g.FillRectangle(New SolidBrush(BackColor), RectArea)
+            End Using
         End If
     End Sub
 
@@ -593,7 +603,9 @@ Partial Public Class JangoList
         If RectArea.Width <= 0 Then Exit Sub
         RectArea.Height = IconVar.Height
         RectArea.Y = HeightVar * (Index - m_FirstVisibleIndex) + TopMargin + TopLineMargin + 3
-        CreateGraphics.DrawImageUnscaled(IconVar, RectArea)
+        Using g As Graphics = CreateGraphics
+            g.DrawImageUnscaled(IconVar, RectArea)
+        End Using
     End Sub
 
     Private Function PrintListEmptyMessage() As Object
@@ -656,7 +668,9 @@ Partial Public Class JangoList
             RectArea.Width = SelectButtonXLocation() - RectArea.X
         End If
         RectArea.Height = TitleFontHeight
-        CreateGraphics.DrawString(MList.Item(Index).Title, TitleFont, SolidBrushVar, RectArea)
+        Using g As Graphics = CreateGraphics
+            g.DrawString(MList.Item(Index).Title, TitleFont, SolidBrushVar, RectArea)
+        End Using
         'AUTHOR
         RectArea.X = LeftMargin + Text2Margin
         RectArea.Y = (RowHeight * (Index - m_FirstVisibleIndex) + TitleFontHeight + TopMargin + TopLineMargin)
@@ -665,7 +679,9 @@ Partial Public Class JangoList
             RectArea.Width = SelectButtonXLocation() - RectArea.X
         End If
         RectArea.Height = AuthorFontHeight
-        CreateGraphics.DrawString(MList.Item(Index).Author, AuthorFont, SolidBrushVar, RectArea)
+        Using g As Graphics = CreateGraphics
+            g.DrawString(MList.Item(Index).Author, AuthorFont, SolidBrushVar, RectArea)
+        End Using
 
         'BUTTON
         If Selected And Selectable Then
@@ -678,13 +694,17 @@ Partial Public Class JangoList
     Private Function GetTitleFontHeight() As Integer
         Dim SizeFVar As New SizeF
         ' Height of a sample string in the font at a 200-pixel layout width, converted to Integer.
-        SizeFVar = CreateGraphics.MeasureString("Hello", TitleFont, 200)
+        Using g As Graphics = CreateGraphics
+            SizeFVar = g.MeasureString("Hello", TitleFont, 200)
+        End Using
         GetTitleFontHeight = SizeFVar.Height
     End Function
 
     Private Function GetAuthorFontHeight() As Integer
         Dim SizeFVar As New SizeF
-        SizeFVar = CreateGraphics.MeasureString("Hello", AuthorFont, 200)
+        Using g As Graphics = CreateGraphics
+            SizeFVar = g.MeasureString("Hello", AuthorFont, 200)
+        End Using
         GetAuthorFontHeight = SizeFVar.Height
     End Function
 
