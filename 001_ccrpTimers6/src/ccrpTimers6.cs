@@ -108,7 +108,7 @@ namespace ccrpTimers6
 			{
 				// count is read before RemoveAt, so a count of 1 in the test below means the list
 				// has just become empty.
-				int count = m_aEventSinkHelpers.Count;
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				if (0 < count)
 				{
 					for(int index = 0; index < count; index++)
@@ -232,7 +232,7 @@ namespace ccrpTimers6
 		{
 			lock(this)
 			{
-				int count = m_aEventSinkHelpers.Count;
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				if (0 < count)
 				{
 					for(int index = 0; index < count; index++)
@@ -274,7 +274,7 @@ namespace ccrpTimers6
 		{
 			lock(this)
 			{
-				int count = m_aEventSinkHelpers.Count;
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				if (0 < count)
 				{
 					for(int index = 0; index < count; index++)

@@ -61,6 +61,7 @@ namespace ccrpTimers6.Tests
         public void RemovingAHandlerNeverAddedChangesNothing()
         {
             __ccrpCountdown_EventProvider provider = new __ccrpCountdown_EventProvider(component);
+            provider.remove_Tick(remaining => calls.Add("before any add"));
             provider.add_Tick(remaining => calls.Add("Tick"));
 
             provider.remove_Tick(remaining => calls.Add("other"));

@@ -202,22 +202,22 @@ namespace jButton {
 			switch (ImageMode) {
 				case ImageModeOptions.Flat:
 					if ((ImageFlat != null)) {
-						using (Graphics g = this.CreateGraphics()) g.DrawImageUnscaled(ImageFlat, 0, 0);
+						e.Graphics.DrawImageUnscaled(ImageFlat, 0, 0);
 					} //End If
 					break;
 				case ImageModeOptions.Pressed:
 					if ((ImagePressed != null)) {
-						using (Graphics g = this.CreateGraphics()) g.DrawImageUnscaled(ImagePressed, 0, 0);
+						e.Graphics.DrawImageUnscaled(ImagePressed, 0, 0);
 					} //End If
 					break;
 				case ImageModeOptions.Raised:
 					if ((ImageRaised != null)) {
-						using (Graphics g = this.CreateGraphics()) g.DrawImageUnscaled(ImageRaised, 0, 0);
+						e.Graphics.DrawImageUnscaled(ImageRaised, 0, 0);
 					} //End If
 					break;
 				case ImageModeOptions.Disabled:
 					if ((ImageDisabled != null)) {
-						using (Graphics g = this.CreateGraphics()) g.DrawImageUnscaled(ImageDisabled, 0, 0);
+						e.Graphics.DrawImageUnscaled(ImageDisabled, 0, 0);
 					} //End If
 					break;
 			}//End Select

@@ -48,6 +48,12 @@ namespace jButton.Tests
                 Assert.Equal(Mode.Disabled, button.ImageMode);
                 button.Enabled = true;
                 Assert.Equal(Mode.Flat, button.ImageMode);
+                ((Bitmap)button.ImageFlat).SetPixel(1, 1, Color.Red);
+                using (Bitmap shown = new Bitmap(80, 40))
+                {
+                    button.DrawToBitmap(shown, new Rectangle(0, 0, 80, 40));
+                    Assert.Equal(Color.Red.ToArgb(), shown.GetPixel(1, 1).ToArgb());
+                }
             }
         }
 

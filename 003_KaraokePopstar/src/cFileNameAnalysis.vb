@@ -81,11 +81,9 @@ Public Class cFileNameAnalysis
                 SubjectToCheck.Artist = ThisSegment
             End If
             If SegmentValue.TitleValue > HighestTitleValue Then
-                OtherPermutation = ThisSegment
-                ' When this is the first positive title score, the runner-up threshold is set to
-                ' that same score. A later segment then becomes OtherPermutation only by beating
-                ' it.
-                NextHighestTitleValue = IIf(HighestTitleValue = 0, SegmentValue.TitleValue, HighestTitleValue)
+                ' The segment that held the best title score so far becomes the runner-up.
+                OtherPermutation = SubjectToCheck.Title
+                NextHighestTitleValue = HighestTitleValue
                 HighestTitleValue = SegmentValue.TitleValue
                 SubjectToCheck.Title = ThisSegment
             ElseIf SegmentValue.TitleValue > NextHighestTitleValue Then
@@ -93,9 +91,9 @@ Public Class cFileNameAnalysis
                 NextHighestTitleValue = SegmentValue.TitleValue
             End If
         Next
-        ' When one segment wins both slots, the title falls back to the last segment that set
-        ' either the best or the runner-up title score. With a single segment that is the same
-        ' text, so Artist and Title stay equal.
+        ' When one segment wins both slots, the title falls back to the runner-up, the segment
+        ' with the next best title score. With a single segment there is none, so Artist and
+        ' Title stay equal.
         If SubjectToCheck.Artist = SubjectToCheck.Title Then
             If OtherPermutation <> "" Then
                 SubjectToCheck.Title = OtherPermutation

@@ -103,6 +103,7 @@ Class cFolderScan
 
     Private Sub FileList(ByRef Folder As String)
         On Error Resume Next
+        If m_StopScan = True Then Exit Sub
         Dim Count As Integer
         Dim Files() As String
         Files = IO.Directory.GetFiles(Folder)

@@ -16,7 +16,7 @@ Public Class cIniFile
         FileNumber = FreeFile()    ' Get unused file number
         FileOpen(FileNumber, File, OpenMode.Input, OpenAccess.Default, OpenShare.Default)
         Do While Not EOF(FileNumber)    ' Loop until end of file.
-            Input(FileNumber, Values)      ' Get ’read in a line
+            Values = LineInput(FileNumber)      ' Get ’read in a line
             If Left(Values.ToLower, Key.Length) = Key.ToLower Then
 
                 ReturnValue = Trim(Right(Values, Values.Length - Key.Length - 1))
@@ -56,7 +56,7 @@ Public Class cIniFile
         FileOpen(iFile, File, OpenMode.Input, OpenAccess.Default, OpenShare.Default)
         FileOpen(tFile, tempFile, OpenMode.Output, OpenAccess.Default, OpenShare.Default)
         Do While Not EOF(iFile)    ' Loop until end of file.
-            Input(iFile, iniFile)      ' Get ’read in a line
+            iniFile = LineInput(iFile)      ' Get ’read in a line
             If Value = "@~" Then
                 If Left(iniFile.ToLower, Len(Key) + 2) = "[" & Key.ToLower & "]" Then
                     PrintLine(tFile, iniFile)

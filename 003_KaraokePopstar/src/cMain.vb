@@ -111,6 +111,7 @@ Public Class cMain
 		End Get
 		Set(ByVal Value As Integer)
 			m_CountDownDelay = Value
+			CountDownTime = Value
 		End Set
 	End Property
 
@@ -337,7 +338,7 @@ Public Class cMain
         m_CurrentTrack = QueryTrackData(TrackID)
         If Load(m_CurrentTrack.mVideoFile, m_CurrentTrack.mAudioFile) Then
             IncrementPlayCount(TrackID)
-            Play()
+            Me.Player.Play()
         End If
     End Sub
 
@@ -438,6 +439,7 @@ Public Class cMain
             Me.fScanProgressDialog = New fScanProgressDlg
             Me.fScanProgressDialog.SelectedFolders = Me.fScannerDialog.SelectedFolders
             Me.fScanProgressDialog.ShowDialog(OwnerForm)
+            Me.fScanProgressDialog.Dispose()
 
             Dim Plural As String
             Select Case m_FilesFound
@@ -456,6 +458,7 @@ Public Class cMain
 		End If
 
         'Make sure that the scanner dialog is totally out of memory
+        Me.fScannerDialog.Dispose()
 		Me.fScannerDialog = Nothing
     End Sub
 
@@ -515,13 +518,14 @@ Public Class cMain
     End Sub
 
     ''' <summary>
-    ''' The finished track is the queue head, so it is popped here. Track_Finished is raised before
+    ''' The finished track is popped here when it is the queue head; a track played by ID from
+    ''' outside the queue leaves the queue as it was. Track_Finished is raised before
     ''' the current track is cleared, so its handler still sees the finished track. The timer then
     ''' starts the next track on a tick once IsPlaying is false.
     ''' </summary>
     Private Sub Player_TrackFinished() Handles Player.TrackFinished
         m_IsPlaying = False
-        Me.PlayList.Pop()
+        If Me.PlayList.ListCount > 0 AndAlso Me.PlayList.Tracks.Item(1).mID = CurrentTrack.mID Then Me.PlayList.Pop()
         RaiseEvent Track_Finished()
         ClearCurrentTrack()
 

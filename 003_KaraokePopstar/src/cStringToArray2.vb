@@ -26,7 +26,7 @@ Public Class cStringToArray2
         Dim Result As String = ""
         If Not Me.StringArray Is Nothing Then
             For I As Integer = Me.StringArray.GetLowerBound(0) To Me.StringArray.GetUpperBound(0)
-                If Result.Length > 0 Then
+                If I > Me.StringArray.GetLowerBound(0) Then
                     Result += Delimiter
                 End If
                 Result += Me.StringArray(I)

@@ -253,7 +253,7 @@ Partial Public Class fMain
             .AuthorFont = ControlFont
             .LeftMargin = leftmargin
             .Text1Margin = Text1Margin
-            .Text2Margin = Text1Margin
+            .Text2Margin = Text2Margin
 
             .CheckedImage = Me.GetResourceImage("star_yellow")
             .SelectedCheckedImage = Me.GetResourceImage("star_orange")
@@ -284,7 +284,7 @@ Partial Public Class fMain
             .AuthorFont = ControlFont
             .LeftMargin = leftmargin
             .Text1Margin = Text1Margin
-            .Text2Margin = Text1Margin
+            .Text2Margin = Text2Margin
 
             .CheckedImage = GetResourceImage("star_yellow")
             .SelectedCheckedImage = GetResourceImage("star_orange")

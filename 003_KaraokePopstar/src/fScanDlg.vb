@@ -25,11 +25,10 @@ Public Class fScanDlg
 
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
         FolderBrowserDialog1.Description = "Select the folder you would like to scan."
-        FolderBrowserDialog1.ShowDialog()
 
-        ' An empty path adds nothing; a chosen folder is added already checked, and no duplicate
-        ' check is made.
-        If FolderBrowserDialog1.SelectedPath.Length > 0 Then
+        ' A cancelled browser or an empty path adds nothing; a chosen folder is added already
+        ' checked, and no duplicate check is made.
+        If FolderBrowserDialog1.ShowDialog() = DialogResult.OK AndAlso FolderBrowserDialog1.SelectedPath.Length > 0 Then
             clbFolders.Items.Add(FolderBrowserDialog1.SelectedPath, True)
         End If
 
@@ -42,6 +41,7 @@ Public Class fScanDlg
         While clbFolders.CheckedItems.Count > 0
             clbFolders.Items.Remove(clbFolders.CheckedItems(0))
         End While
+        SetScanButtonState()
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click

@@ -81,7 +81,13 @@ Public Class JobTests
         Ini.WriteINI(Fixture.SettingsFile, "Folder0", Ui.Folder)
         Ini.WriteINI(Fixture.SettingsFile, "Folder0Checked", "True")
         Open()
-        Ui.OnDialog("fScanDlg") = Sub(Dialog) CType(Dialog, fScanDlg).btnScan.PerformClick()
+        Ui.OnDialog("DialogForm") = Sub(Browser) Browser.DialogResult = DialogResult.Cancel
+        Ui.OnDialog("fScanDlg") = Sub(Dialog)
+                                      Dim Scan As fScanDlg = CType(Dialog, fScanDlg)
+                                      Scan.FolderBrowserDialog1.SelectedPath = Ui.Folder
+                                      Scan.btnAdd.PerformClick()
+                                      Scan.btnScan.PerformClick()
+                                  End Sub
 
         Window.mnuFileScan.PerformClick()
         Ui.OnDialog.Clear()

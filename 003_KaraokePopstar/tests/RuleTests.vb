@@ -142,6 +142,19 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub PlayingATrackByIDCountsOnePlayAndLeavesTheQueueAsItWas()
+        Dim Core As cMain = Me.Core()
+        Dim Queued As Integer() = Queue(Core, "Cher - Believe")
+        Dim Direct As Integer = Ui.AddTrack("Barry Manilow - Mandy", 30)
+
+        Core.Play(Direct)
+
+        Assert.Equal("1", Core.DBR.GetRecords("tracks", "ID = " & Direct)(1, "PlayCount"))
+        Assert.True(Fixture.WaitFor(Function() Events.Contains("Finished"), 3000))
+        Assert.True(Core.IsInPlaylist(Queued(0)))
+    End Sub
+
+    <Fact>
     Public Sub TrialDaysRemainingForAFreshAnOldAndAFutureStart()
         Assert.Equal(30, New Mimbari().DaysRemaining())
         Assert.False(New Mimbari().TrialExpired())

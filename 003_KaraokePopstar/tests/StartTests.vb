@@ -53,6 +53,9 @@ Public Class StartTests
         Track = Analysis.Analyze("Sing-Along - Jingle Bells", "-")
         Assert.Equal("Sing-Along", Track.Artist)
 
+        Track = Analysis.Analyze("Ben & Jerry - Hi", "-")
+        Assert.Equal({"Ben & Jerry", "Hi"}, {Track.Artist, Track.Title})
+
         Track = Analysis.Analyze("Believe", "-")
         Assert.Equal("Believe", Track.Artist)
         Assert.Equal("Believe", Track.Title)
@@ -65,12 +68,12 @@ Public Class StartTests
 
         Assert.Null(Ini.ReadINI(File, "SortKey"))
         Ini.WriteINI(File, "SortKey", "2")
-        Ini.WriteINI(File, "Folder0", "/music")
+        Ini.WriteINI(File, "Folder0", "/music/Rock, Pop")
         Ini.WriteINI(File, "SortKey", "3")
 
         Assert.Equal("3", Ini.ReadINI(File, "SortKey"))
-        Assert.Equal("/music", Ini.ReadINI(File, "folder0"))
-        Assert.Equal({"SortKey=3", "Folder0=/music"}, IO.File.ReadAllLines(File))
+        Assert.Equal("/music/Rock, Pop", Ini.ReadINI(File, "folder0"))
+        Assert.Equal({"SortKey=3", "Folder0=/music/Rock, Pop"}, IO.File.ReadAllLines(File))
     End Sub
 
     <Fact>
@@ -91,8 +94,8 @@ Public Class StartTests
         Fixture.MakeTrack("Four", 1, True, "Second")
         Fixture.MakeTrack("Five", 1, True, "Second")
         Folders.Items.Clear()
-        Folders.Items.Add(IO.Path.Combine(Fixture.Folder, "Second"), True)
         Folders.Items.Add(Fixture.Folder, True)
+        Folders.Items.Add(IO.Path.Combine(Fixture.Folder, "Second"), True)
         Dim Stopping As New fScanProgressDlg With {.SelectedFolders = Folders.CheckedItems}
         AddHandler Stopping.Found, Sub(FilePath As String)
                                        Found.Add(FilePath)

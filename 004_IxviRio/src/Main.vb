@@ -253,7 +253,7 @@ Friend Class DBCommandQueries
             DataLink.Connection.Open()
             Return True
         Catch
-            MsgBox(Err.Description, MsgBoxStyle.Critical, "OpenConnection")
+            RaiseEvent ODBCErrorFound(Err.Description)
             Return False
         End Try
     End Function

@@ -105,6 +105,14 @@ Public Class DataManagerTests
         Assert.Equal(0, DBR.FindRecordCount("no_such_table", ""))
         Assert.Contains("no_such_table", DBR.LastErrorMessage)
         Assert.Null(DBR.GetRecords("no_such_table", ""))
+
+        Dim Unopenable As New DataManager With {.ShowErrorMessages = False}
+        Unopenable.DataLink.DataSource = IO.Path.Combine(DatabaseFile, "none.vdb")
+        Dim BoxCloser As New Windows.Forms.Timer With {.Interval = 200, .Enabled = True}
+        AddHandler BoxCloser.Tick, Sub() If Windows.Forms.Application.OpenForms.Count > 0 Then Windows.Forms.Application.OpenForms(0).Close()
+        Assert.Equal(0, Unopenable.FindRecordCount("tracks", ""))
+        BoxCloser.Dispose()
+        Assert.False(String.IsNullOrEmpty(Unopenable.LastErrorMessage))
     End Sub
 
     <Fact>

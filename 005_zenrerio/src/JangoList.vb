@@ -479,8 +479,8 @@ Partial Public Class JangoList
         Using g As Graphics = CreateGraphics
             g.DrawLine(PenVar, Point1, Point2)
         End Using
-        PenVar = Nothing
-        HatchBrushVar = Nothing
+        PenVar.Dispose()
+        HatchBrushVar.Dispose()
     End Sub
 
     Private Sub DrawRowBackground_old(ByVal Index As Integer, ByVal Selected As Boolean)
@@ -747,7 +747,7 @@ Partial Public Class JangoList
             'redraw new selection
             PrintRow(SelectedIndex, True)
             'redraw the item just below so that it does not overlap new selection
-            If SelectedIndex < MList.Count Then
+            If SelectedIndex < MList.Count - 1 Then
                 ' Inside the view only three rows are repainted, not the whole list. The row below
                 ' the new selection is repainted so that its divider line is left out under the
                 ' selected row.
@@ -840,8 +840,10 @@ Partial Public Class JangoList
 
     Private Sub UI_CaltedorList_KeyDown(ByVal e As System.Windows.Forms.KeyEventArgs)
         Select Case e.KeyCode
-            ' Enter and Space behave like clicking the play button on the selected row.
+            ' Enter and Space behave like clicking the play button on the selected row, and do
+            ' nothing while no row is selected.
             Case Keys.Enter, Keys.Space
+                If SelectedIndex < 0 Then Return
                 CheckItem(SelectedIndex, Not MList(SelectedIndex))
                 RaiseEvent PlayButtonClicked(SelectedIndex, MList.Item(SelectedIndex))
         End Select
@@ -860,12 +862,14 @@ Partial Public Class JangoList
         ' TopMargin 0 give row 2, so FirstVisibleIndex + 2 is selected; clicks below the last item
         ' are clamped by SetSelection.
         Dim mPoint As Point = Me.PointToClient(MousePosition)
-        UI_SelectItem(Int(Int(mPoint.Y / (RowHeight + TopMargin)) + FirstVisibleIndex))
+        UI_SelectItem(Int(Int((mPoint.Y - TopMargin) / RowHeight) + FirstVisibleIndex))
     End Sub
 
     Protected Overrides Function IsInputKey(ByVal keyData As Keys) As Boolean
         ' Arrow keys move the selection by one row. PageUp and PageDown scroll the view a page
-        ' without moving the selection.
+        ' without moving the selection. These keys are kept as input keys, so they do not move
+        ' the focus.
+        IsInputKey = True
         Select Case keyData
             Case Keys.Left, Keys.Up
                 SelectUp()
@@ -875,6 +879,8 @@ Partial Public Class JangoList
                 ScrollPageDown()
             Case Keys.PageUp
                 ScrollPageUp()
+            Case Else
+                IsInputKey = MyBase.IsInputKey(keyData)
         End Select
     End Function
 

@@ -92,6 +92,8 @@ Public Class JangoListTests
     <Fact>
     Public Sub PlayButtonEnterAndSpaceToggleTheSelectedRow()
         Fill(3)
+        List.KeyDown(Keys.Enter)
+        Assert.Empty(Events)
         List.SetSelection(1)
         Events.Clear()
         Click(List.SelectButton)

@@ -240,7 +240,7 @@ namespace CDGPlayer {
             lock (this) {
                 // cnt is the count taken before any removal, which is what the later cnt > 1 test
                 // relies on.
-                int cnt = this.m_aEventSinkHelpers.Count;
+                int cnt = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 int i = 0;
                 if ((0 < cnt)) {
                     do  {
@@ -299,7 +299,7 @@ namespace CDGPlayer {
         /// </summary>
         public void remove_FilePlayingEnded(__CDG_FilePlayingEndedEventHandler handler) {
             lock (this) {
-                int cnt = this.m_aEventSinkHelpers.Count;
+                int cnt = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 int i = 0;
                 if ((0 < cnt)) {
                     do  {
@@ -350,7 +350,7 @@ namespace CDGPlayer {
         /// </summary>
         public void remove_FilePlayingPaused(__CDG_FilePlayingPausedEventHandler handler) {
             lock (this) {
-                int cnt = this.m_aEventSinkHelpers.Count;
+                int cnt = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 int i = 0;
                 if ((0 < cnt)) {
                     do  {
@@ -398,7 +398,7 @@ namespace CDGPlayer {
         /// </summary>
         public void remove_FilePlayingStopped(__CDG_FilePlayingStoppedEventHandler handler) {
             lock (this) {
-                int cnt = this.m_aEventSinkHelpers.Count;
+                int cnt = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 int i = 0;
                 if ((0 < cnt)) {
                     do  {
@@ -446,7 +446,7 @@ namespace CDGPlayer {
         /// </summary>
         public void remove_FileLoaded(__CDG_FileLoadedEventHandler handler) {
             lock (this) {
-                int cnt = this.m_aEventSinkHelpers.Count;
+                int cnt = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 int i = 0;
                 if ((0 < cnt)) {
                     do  {
@@ -493,7 +493,7 @@ namespace CDGPlayer {
         /// </summary>
         public void remove_ScreenMouseUp(__CDG_ScreenMouseUpEventHandler handler) {
             lock (this) {
-                int cnt = this.m_aEventSinkHelpers.Count;
+                int cnt = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 int i = 0;
                 if ((0 < cnt)) {
                     do  {
@@ -541,7 +541,7 @@ namespace CDGPlayer {
         /// </summary>
         public void remove_NewBorderColor(__CDG_NewBorderColorEventHandler handler) {
             lock (this) {
-                int cnt = this.m_aEventSinkHelpers.Count;
+                int cnt = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 int i = 0;
                 if ((0 < cnt)) {
                     do  {
@@ -773,7 +773,7 @@ namespace CDGPlayer {
         /// </summary>
         public void remove_FilePlayingEnded(__CDGProcessor_FilePlayingEndedEventHandler handler) {
             lock (this) {
-                int cnt = this.m_aEventSinkHelpers.Count;
+                int cnt = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 int i = 0;
                 if ((0 < cnt)) {
                     do  {
@@ -820,7 +820,7 @@ namespace CDGPlayer {
         /// </summary>
         public void remove_FilePlayingPaused(__CDGProcessor_FilePlayingPausedEventHandler handler) {
             lock (this) {
-                int cnt = this.m_aEventSinkHelpers.Count;
+                int cnt = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 int i = 0;
                 if ((0 < cnt)) {
                     do  {
@@ -867,7 +867,7 @@ namespace CDGPlayer {
         /// </summary>
         public void remove_FilePlayingStopped(__CDGProcessor_FilePlayingStoppedEventHandler handler) {
             lock (this) {
-                int cnt = this.m_aEventSinkHelpers.Count;
+                int cnt = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 int i = 0;
                 if ((0 < cnt)) {
                     do  {
@@ -914,7 +914,7 @@ namespace CDGPlayer {
         /// </summary>
         public void remove_FileLoaded(__CDGProcessor_FileLoadedEventHandler handler) {
             lock (this) {
-                int cnt = this.m_aEventSinkHelpers.Count;
+                int cnt = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 int i = 0;
                 if ((0 < cnt)) {
                     do  {
@@ -961,7 +961,7 @@ namespace CDGPlayer {
         /// </summary>
         public void remove_ScreenMouseUp(__CDGProcessor_ScreenMouseUpEventHandler handler) {
             lock (this) {
-                int cnt = this.m_aEventSinkHelpers.Count;
+                int cnt = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 int i = 0;
                 if ((0 < cnt)) {
                     do  {
@@ -1010,7 +1010,7 @@ namespace CDGPlayer {
         /// </summary>
         public void remove_NewBorderColor(__CDGProcessor_NewBorderColorEventHandler handler) {
             lock (this) {
-                int cnt = this.m_aEventSinkHelpers.Count;
+                int cnt = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 int i = 0;
                 if ((0 < cnt)) {
                     do  {
