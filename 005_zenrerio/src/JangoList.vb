@@ -410,14 +410,14 @@ Partial Public Class JangoList
         ' Y just past the last item. Example: 3 items from index 0, RowHeight 34, TopMargin 0 and
         ' TopLineMargin 1 give 103. The strip from 103 to the bottom is filled with BackColor,
         ' erasing rows left there by an earlier scroll position.
-        Dim HeightVar As Integer = (RowHeight * (MList.Count - m_FirstVisibleIndex) + TopMargin + TopLineMargin)
+        Dim ListBottom As Integer = (RowHeight * (MList.Count - m_FirstVisibleIndex) + TopMargin + TopLineMargin)
 
         'paint area below the last item in the list
-        If Height > HeightVar Then
+        If Height > ListBottom Then
             RectArea.X = 0
-            RectArea.Y = HeightVar
+            RectArea.Y = ListBottom
             RectArea.Width = Width
-            RectArea.Height = Height - HeightVar
+            RectArea.Height = Height - ListBottom
             Using g As Graphics = CreateGraphics
                 g.FillRectangle(New SolidBrush(BackColor), RectArea)
             End Using
@@ -464,23 +464,23 @@ Partial Public Class JangoList
     End Sub
 
     Private Sub DrawDividerLine(ByVal Index As Integer)
-        Dim HatchBrushVar As Drawing2D.HatchBrush
-        Dim PenVar As Pen
+        Dim DividerBrush As Drawing2D.HatchBrush
+        Dim DividerPen As Pen
         Dim Point1 As New Point
         Dim Point2 As New Point
         ' The dashed look comes from a DarkVertical hatch alternating DividerLineColor with
         ' BackColor. The line sits on the top edge of the row at Index.
-        HatchBrushVar = New Drawing2D.HatchBrush(Drawing2D.HatchStyle.DarkVertical, DividerLineColor, BackColor)
-        PenVar = New Pen(HatchBrushVar)
+        DividerBrush = New Drawing2D.HatchBrush(Drawing2D.HatchStyle.DarkVertical, DividerLineColor, BackColor)
+        DividerPen = New Pen(DividerBrush)
         Point1.X = 0
         Point1.Y = (RowHeight * (Index - m_FirstVisibleIndex) + TopMargin)
         Point2.X = Width
         Point2.Y = Point1.Y
         Using g As Graphics = CreateGraphics
-            g.DrawLine(PenVar, Point1, Point2)
+            g.DrawLine(DividerPen, Point1, Point2)
         End Using
-        PenVar.Dispose()
-        HatchBrushVar.Dispose()
+        DividerPen.Dispose()
+        DividerBrush.Dispose()
     End Sub
 
     Private Sub DrawRowBackground_old(ByVal Index As Integer, ByVal Selected As Boolean)
@@ -555,15 +555,15 @@ Partial Public Class JangoList
 
             With PlayButton
                 .Left = SelectButtonXLocation()
-                Dim HeightVar As Integer
-                HeightVar = (RowHeight * (Index - m_FirstVisibleIndex) + TopMargin)
+                Dim RowTop As Integer
+                RowTop = (RowHeight * (Index - m_FirstVisibleIndex) + TopMargin)
                 ' Centres the button vertically when the row is taller than it. Example: RowHeight
                 ' 34 and a 16-pixel button give an offset of 9; otherwise the button is aligned to
                 ' the row top.
                 If RowHeight > PlayButton.Height Then
-                    .Top = HeightVar + ((RowHeight - PlayButton.Height) / 2)
+                    .Top = RowTop + ((RowHeight - PlayButton.Height) / 2)
                 Else
-                    .Top = HeightVar
+                    .Top = RowTop
                 End If
 
                 .Visible = True
@@ -572,27 +572,25 @@ Partial Public Class JangoList
     End Sub
 
     Private Sub DrawIcon(ByVal Index As Integer)
-        Dim IconVar As Image
+        Dim RowIcon As Image
         Dim RectArea As New Rectangle
-        Dim HeightVar As Integer
-        HeightVar = RowHeight
         ' Picks one of four images from the selected and checked states. If the matching image is
         ' not set, no icon is drawn.
         If Index = SelectedIndex Then
             If MList.Item(Index).Checked Then
                 If SelectedCheckedImage Is Nothing Then Return
-                IconVar = SelectedCheckedImage
+                RowIcon = SelectedCheckedImage
             Else
                 If SelectedUnCheckedImage Is Nothing Then Return
-                IconVar = SelectedUnCheckedImage
+                RowIcon = SelectedUnCheckedImage
             End If
         Else
             If MList.Item(Index).Checked Then
                 If CheckedImage Is Nothing Then Return
-                IconVar = CheckedImage
+                RowIcon = CheckedImage
             Else
                 If UnCheckedImage Is Nothing Then Return
-                IconVar = UnCheckedImage
+                RowIcon = UnCheckedImage
             End If
         End If
         RectArea.X = LeftMargin
@@ -601,10 +599,10 @@ Partial Public Class JangoList
         ' own size, 3 pixels below the row's top line margin.
         RectArea.Width = Text1Margin - LeftMargin
         If RectArea.Width <= 0 Then Exit Sub
-        RectArea.Height = IconVar.Height
-        RectArea.Y = HeightVar * (Index - m_FirstVisibleIndex) + TopMargin + TopLineMargin + 3
+        RectArea.Height = RowIcon.Height
+        RectArea.Y = RowHeight * (Index - m_FirstVisibleIndex) + TopMargin + TopLineMargin + 3
         Using g As Graphics = CreateGraphics
-            g.DrawImageUnscaled(IconVar, RectArea)
+            g.DrawImageUnscaled(RowIcon, RectArea)
         End Using
     End Sub
 
@@ -619,7 +617,7 @@ Partial Public Class JangoList
     ''' 236, so it returns False.
     ''' </summary>
     Private Function PrintRow(ByVal Index As Integer, Optional ByVal Selected As Boolean = False) As Boolean
-        Dim SolidBrushVar As SolidBrush
+        Dim TextBrush As SolidBrush
         Dim FontColor As Color
         Dim RectArea As New RectangleF
 
@@ -628,7 +626,7 @@ Partial Public Class JangoList
         Else
             FontColor = TextColor
         End If
-        SolidBrushVar = New SolidBrush(FontColor)
+        TextBrush = New SolidBrush(FontColor)
         TitleFontHeight = GetTitleFontHeight()
         AuthorFontHeight = GetAuthorFontHeight()
         'Initialize return value
@@ -640,7 +638,7 @@ Partial Public Class JangoList
             PrintRow = False
         End If
         If Selected And Selectable Then
-            SolidBrushVar = New SolidBrush(SelectedTextColor)
+            TextBrush = New SolidBrush(SelectedTextColor)
         End If
         ' The background is painted before the divider, icon and text so those are drawn on top of
         ' it.
@@ -669,7 +667,7 @@ Partial Public Class JangoList
         End If
         RectArea.Height = TitleFontHeight
         Using g As Graphics = CreateGraphics
-            g.DrawString(MList.Item(Index).Title, TitleFont, SolidBrushVar, RectArea)
+            g.DrawString(MList.Item(Index).Title, TitleFont, TextBrush, RectArea)
         End Using
         'AUTHOR
         RectArea.X = LeftMargin + Text2Margin
@@ -680,7 +678,7 @@ Partial Public Class JangoList
         End If
         RectArea.Height = AuthorFontHeight
         Using g As Graphics = CreateGraphics
-            g.DrawString(MList.Item(Index).Author, AuthorFont, SolidBrushVar, RectArea)
+            g.DrawString(MList.Item(Index).Author, AuthorFont, TextBrush, RectArea)
         End Using
 
         'BUTTON
@@ -692,20 +690,20 @@ Partial Public Class JangoList
     End Function
 
     Private Function GetTitleFontHeight() As Integer
-        Dim SizeFVar As New SizeF
+        Dim TextSize As New SizeF
         ' Height of a sample string in the font at a 200-pixel layout width, converted to Integer.
         Using g As Graphics = CreateGraphics
-            SizeFVar = g.MeasureString("Hello", TitleFont, 200)
+            TextSize = g.MeasureString("Hello", TitleFont, 200)
         End Using
-        GetTitleFontHeight = SizeFVar.Height
+        GetTitleFontHeight = TextSize.Height
     End Function
 
     Private Function GetAuthorFontHeight() As Integer
-        Dim SizeFVar As New SizeF
+        Dim TextSize As New SizeF
         Using g As Graphics = CreateGraphics
-            SizeFVar = g.MeasureString("Hello", AuthorFont, 200)
+            TextSize = g.MeasureString("Hello", AuthorFont, 200)
         End Using
-        GetAuthorFontHeight = SizeFVar.Height
+        GetAuthorFontHeight = TextSize.Height
     End Function
 
     Private ReadOnly Property RowsVisibleCount() As Integer
@@ -722,8 +720,8 @@ Partial Public Class JangoList
     Private Sub UI_SelectItem(ByVal Value As Integer)
         If Not Selectable Then Return
         If Not MList.Count >= 1 Then Return
-        Dim OldVar As Integer
-        OldVar = SelectedIndex
+        Dim PreviousIndex As Integer
+        PreviousIndex = SelectedIndex
         ' SetSelection runs first so SelectedIndex already names the new row when rows are
         ' redrawn.
         SetSelection(Value)
@@ -743,7 +741,7 @@ Partial Public Class JangoList
             ScrollBar1.Value = FirstVisibleIndex
         Else
             'Value is within the visible range of the list
-            PrintRow(OldVar, False)
+            PrintRow(PreviousIndex, False)
             'redraw new selection
             PrintRow(SelectedIndex, True)
             'redraw the item just below so that it does not overlap new selection
@@ -818,11 +816,11 @@ Partial Public Class JangoList
     ''' because RowHeight reads them.
     ''' </summary>
     Private Function AvailableRows() As Integer
-        Dim HeightVar As Integer
+        Dim ListHeight As Integer
         TitleFontHeight = GetTitleFontHeight()
         AuthorFontHeight = GetAuthorFontHeight()
-        HeightVar = Height - TopMargin - BottomMargin
-        AvailableRows = Fix(HeightVar / RowHeight)
+        ListHeight = Height - TopMargin - BottomMargin
+        AvailableRows = Fix(ListHeight / RowHeight)
     End Function
 
     Private Function RowFitsInDisplay(ByVal Index As Integer) As Boolean
@@ -838,7 +836,7 @@ Partial Public Class JangoList
         End If
     End Function
 
-    Private Sub UI_CaltedorList_KeyDown(ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub UI_JangoList_KeyDown(ByVal e As System.Windows.Forms.KeyEventArgs)
         Select Case e.KeyCode
             ' Enter and Space behave like clicking the play button on the selected row, and do
             ' nothing while no row is selected.
@@ -853,16 +851,16 @@ Partial Public Class JangoList
     ''' Drawing goes through PaintList, which uses CreateGraphics rather than the event's Graphics.
     ''' The same code therefore serves both Paint and direct repaints after scrolling or selection.
     ''' </summary>
-    Private Sub Jangolist_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
+    Private Sub JangoList_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         PaintList()
     End Sub
 
-    Private Sub Jangolist_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
+    Private Sub JangoList_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
         ' Converts the row under the pointer to an index. Example: Y 75, RowHeight 34 and
         ' TopMargin 0 give row 2, so FirstVisibleIndex + 2 is selected; clicks below the last item
         ' are clamped by SetSelection.
-        Dim mPoint As Point = Me.PointToClient(MousePosition)
-        UI_SelectItem(Int(Int((mPoint.Y - TopMargin) / RowHeight) + FirstVisibleIndex))
+        Dim ClickPoint As Point = Me.PointToClient(MousePosition)
+        UI_SelectItem(Int(Int((ClickPoint.Y - TopMargin) / RowHeight) + FirstVisibleIndex))
     End Sub
 
     Protected Overrides Function IsInputKey(ByVal keyData As Keys) As Boolean
@@ -885,11 +883,11 @@ Partial Public Class JangoList
     End Function
 
 
-    Private Sub CaltedorList_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
-        UI_CaltedorList_KeyDown(e)
+    Private Sub JangoList_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+        UI_JangoList_KeyDown(e)
     End Sub
 
-    Private Sub CaltedorList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub JangoList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         IsLoaded = True
         ' Exposes the designer's play button and link through public fields; both are Nothing
         ' until this runs.
@@ -897,7 +895,7 @@ Partial Public Class JangoList
         EmptyList = linkEmptyMessage
     End Sub
 
-    Private Sub CaltedorList_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub JangoList_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' Adjusts scroll position and scrollbar for the new size, then Refresh repaints through
         ' PaintList.
         UI_Resize()
@@ -914,7 +912,7 @@ Partial Public Class JangoList
         Me.Focus()
     End Sub
 
-    Private Sub CaltedorList_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.DoubleClick
+    Private Sub JangoList_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.DoubleClick
     End Sub
 
     Private Sub PlayButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PlayButton.Click
@@ -928,7 +926,7 @@ Partial Public Class JangoList
         ' clicked.
         Me.Focus()
     End Sub
-    Private Sub CaltedorList_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseWheel
+    Private Sub JangoList_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseWheel
         ' Scrolls one row per wheel event whatever the size of Delta: negative scrolls down,
         ' positive scrolls up. The scrollbar is then synced to the new position.
         Select Case e.Delta
@@ -940,7 +938,7 @@ Partial Public Class JangoList
         UpdateScrollbar()
     End Sub
 
-    Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linkEmptyMessage.LinkClicked
+    Private Sub linkEmptyMessage_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linkEmptyMessage.LinkClicked
         ' Forwards a click on the empty list's link to the host as EmptyLinkClicked.
         RaiseEvent EmptyLinkClicked()
     End Sub
