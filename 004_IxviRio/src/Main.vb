@@ -614,9 +614,9 @@ Public Class DataManager
         Dim objMatrix As New DataMatrix
         Dim objDS As DataSet
         Dim SQL As String
-        Dim sChopper As String = ""
+        Dim sWhereClause As String = ""
         If Not SearchExpression = "" Then
-            sChopper = " WHERE " & SearchExpression
+            sWhereClause = " WHERE " & SearchExpression
         End If
         Dim sColumn As String
         Dim iRow As Integer
@@ -624,7 +624,7 @@ Public Class DataManager
         Dim objRow As DataRow
         Dim objTable As DataTable
 
-        SQL = "SELECT " & MakeSelectExpression() & " FROM " & TableName & sChopper & " " & MakeSortByPhrase()
+        SQL = "SELECT " & MakeSelectExpression() & " FROM " & TableName & sWhereClause & " " & MakeSortByPhrase()
         objDS = objCmds.SQLToDataset(SQL, TableName, StartRecord - 1, MaxRecords)
 
         If objDS Is Nothing Then
@@ -651,14 +651,14 @@ Public Class DataManager
     End Function
 
     Public Function FindRecordCount(ByVal TableName As String, ByVal SearchExpression As String) As Integer
-        Dim sChopper As String
+        Dim sWhereClause As String
         Dim sSQL As String
 
-        sChopper = ""
+        sWhereClause = ""
         If Not SearchExpression = "" Then
-            sChopper = " WHERE " & SearchExpression
+            sWhereClause = " WHERE " & SearchExpression
         End If
-        sSQL = "SELECT COUNT(*) FROM " & TableName & sChopper
+        sSQL = "SELECT COUNT(*) FROM " & TableName & sWhereClause
         Return objCmds.ExecuteScalar(sSQL)
 
     End Function
