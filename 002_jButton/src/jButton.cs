@@ -54,7 +54,7 @@ namespace jButton {
 			this.MouseUp += new MouseEventHandler(this.jButton_MouseUp);
 			this.MouseLeave += new EventHandler(this.jButton_MouseLeave);
 			this.EnabledChanged += new EventHandler(this.jButton_EnabledChanged);
-			this.Load += new EventHandler(this.UserControl1_Load);
+			this.Load += new EventHandler(this.jButton_Load);
 			// Created here and switched off in the Load handler.
 			RestoreTmr = new System.Windows.Forms.Timer();
 			//Required by the Component Designer
@@ -188,8 +188,8 @@ namespace jButton {
 		}//End Sub
 		#endregion
 		#region " Events "
-		#region " UserControl1_Load "
-		private void UserControl1_Load(object sender, EventArgs e)
+		#region " Button Load "
+		private void jButton_Load(object sender, EventArgs e)
 		{
 			RestoreTmr.Enabled = false;
 		}//End Sub
