@@ -74,7 +74,7 @@ namespace ccrpTimers6
 			Guid g ;
 			g = new Guid(new byte[] { 0x2a, 0x59, 0xf1, 0x42, 0x0c, 0x83, 0xd2, 0x11, 0xbb, 0xde, 0x00, 0x55, 0x00, 0x3b, 0x26, 0xde });
 			m_ConnectionPointContainer.FindConnectionPoint(ref g, out tmp);
-			m_ConnectionPoint = (UCOMIConnectionPoint)tmp;
+			m_ConnectionPoint = tmp;
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}
 		
@@ -206,7 +206,7 @@ namespace ccrpTimers6
 			// by this byte array.
 			g = new Guid(new byte[] { 0x33, 0x59, 0xf1, 0x42, 0x0c, 0x83, 0xd2, 0x11, 0xbb, 0xde, 0x00, 0x55, 0x00, 0x3b, 0x26, 0xde });
 			m_ConnectionPointContainer.FindConnectionPoint(ref g, out tmp);
-			m_ConnectionPoint = (UCOMIConnectionPoint)tmp;
+			m_ConnectionPoint = tmp;
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}
 		

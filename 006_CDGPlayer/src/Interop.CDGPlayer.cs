@@ -198,7 +198,7 @@ namespace CDGPlayer {
             // Under the COM connection point contract, asking for an IID the component does not
             // source fails, and interop turns that failure into an exception here.
             this.m_ConnectionPointContainer.FindConnectionPoint(ref IID___CDG_Event, out tmp);
-            this.m_ConnectionPoint = ((System.Runtime.InteropServices.UCOMIConnectionPoint)(tmp));
+            this.m_ConnectionPoint = tmp;
             // A fresh list here also replaces the null left behind when the last helper was
             // removed.
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
@@ -743,7 +743,7 @@ namespace CDGPlayer {
                     64, 
                     179});
             this.m_ConnectionPointContainer.FindConnectionPoint(ref IID_e__CDGProcessor_Event, out tmp);
-            this.m_ConnectionPoint = ((System.Runtime.InteropServices.UCOMIConnectionPoint)(tmp));
+            this.m_ConnectionPoint = tmp;
             // Also replaces the null list left after the last removal.
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }

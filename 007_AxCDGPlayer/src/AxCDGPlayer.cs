@@ -61,7 +61,7 @@ namespace AxCDGPlayer
         {
         }
 
-        #region PrPs
+        #region Properties
 
         /// <summary>
         /// Write-only and hidden from the designer, so it can only be set from code, and the value
@@ -112,7 +112,7 @@ namespace AxCDGPlayer
         }
         #endregion
 
-        #region CrEvs
+        #region Events
 
         /// <summary>
         /// Synchronized accessors lock on this instance, so adding or removing handlers from
@@ -133,7 +133,7 @@ namespace AxCDGPlayer
         public event __CDG_NewBorderColorEventHandler NewBorderColor { [MethodImpl(MethodImplOptions.Synchronized)] add { newBorderColor += value; } [MethodImpl(MethodImplOptions.Synchronized)] remove { newBorderColor -= value; } }
         #endregion
 
-        #region MeHs
+        #region Methods
         public virtual void Pause()
         {
             if (ocx == null) throw new AxHost.InvalidActiveXStateException("Pause", AxHost.ActiveXInvokeKind.MethodInvoke);
