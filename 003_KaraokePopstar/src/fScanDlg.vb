@@ -101,8 +101,8 @@ Public Class fScanDlg
     ''' </summary>
     Private Sub clbFolders_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles clbFolders.ItemCheck
         Dim P As Integer = 0
-        P += CInt(IIf(e.NewValue = 1, 1, 0))
-        P += CInt(IIf(e.NewValue = 0, -1, 0))
+        P += CInt(IIf(e.NewValue = CheckState.Checked, 1, 0))
+        P += CInt(IIf(e.NewValue = CheckState.Unchecked, -1, 0))
         btnScan.Enabled = (clbFolders.CheckedItems.Count + P) > 0
     End Sub
 End Class

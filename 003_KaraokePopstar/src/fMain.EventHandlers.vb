@@ -86,7 +86,7 @@ Partial Public Class fMain
         Me.JangoList1.AddItem(ID, Title, Artist, Selected, False)
     End Sub
 
-    Private Sub MenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileExit.Click
+    Private Sub mnuFileExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileExit.Click
         UI_MenuFileExit()
     End Sub
 
@@ -326,7 +326,7 @@ Partial Public Class fMain
         UI_MenuFullScreen()
     End Sub
 
-    Private Sub Panel4_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pnlAllTracksTab.Paint
+    Private Sub pnlAllTracksTab_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pnlAllTracksTab.Paint
         UI_PanelTabPaint()
     End Sub
 
@@ -556,7 +556,7 @@ Partial Public Class fMain
         SaveSettings()
     End Sub
 
-    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpPurchase.Click
+    Private Sub mnuHelpPurchase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpPurchase.Click
         UI_Register()
     End Sub
 

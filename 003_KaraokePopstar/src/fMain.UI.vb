@@ -173,8 +173,7 @@ Partial Public Class fMain
         ' A new ResourceManager is built on every call, and images are looked up by name in the
         ' karaoke resource set of this assembly.
         Dim objResManager As System.Resources.ResourceManager = New System.Resources.ResourceManager("Karaoke_Popstar.karaoke", asm)
-        Dim className As System.Drawing.Image = CType(objResManager.GetObject(ImageName), System.Drawing.Image)
-        Return className
+        Return CType(objResManager.GetObject(ImageName), System.Drawing.Image)
     End Function
 
     Private Sub UI_InitializeControls()
